@@ -1,0 +1,18 @@
+namespace CalriNo.CommonLib.Protocol
+{
+	public class AtStopCurSeqReader
+	{
+        /// <summary>
+        /// Message ID that identifies this command in the byte protocol.
+        /// </summary>
+        public static readonly int ID = 1123;
+
+		public AtStopCurSeqReader()
+		{
+		}
+
+		public AtStopCurSeqReader(byte[] pbyteData)
+		{
+		}
+	}
+}

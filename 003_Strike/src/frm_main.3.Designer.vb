@@ -1,0 +1,50 @@
+Partial Class frm_main
+    Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
+
+    Friend WithEvents com_ImmFiltroRiscala As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents chk_ImmBloccaAsseY As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents KryptonLabel11 As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents num_Ripetizioni As ComponentFactory.Krypton.Toolkit.KryptonNumericUpDown
+    Friend WithEvents com_ImmDirezioneRaster As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents grp_PropSpec As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents KryptonPanel1 As ComponentFactory.Krypton.Toolkit.KryptonPanel
+    Friend WithEvents KryptonLabel12 As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents chk_BloccaProporzioni As ComponentFactory.Krypton.Toolkit.KryptonCheckButton
+    Friend WithEvents num_Step As ComponentFactory.Krypton.Toolkit.KryptonNumericUpDown
+    Friend WithEvents KryptonLabel13 As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents conMenu_Penne As ComponentFactory.Krypton.Toolkit.KryptonContextMenu
+    Friend WithEvents KryptonContextMenuItems1 As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItems
+    Friend WithEvents KryptonContextMenuItem1 As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem
+    Friend WithEvents ConMenuItem_ImgLimitaPotenza As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem
+    Friend WithEvents KryptonContextMenuSeparator3 As ComponentFactory.Krypton.Toolkit.KryptonContextMenuSeparator
+    Friend WithEvents ConMenuItem_ImgRipristinaPotenza As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem
+    Friend WithEvents num_ImmPrecisione As ComponentFactory.Krypton.Toolkit.KryptonNumericUpDown
+    Friend WithEvents KryptonLabel14 As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents Tab_Layer As System.Windows.Forms.TabControl
+    Friend WithEvents Tab_PageLayer1 As System.Windows.Forms.TabPage
+    Friend WithEvents btn_AddLayer As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btn_EliminaLayer As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btn_SpostaObjGiu As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btn_SpostaObjSu As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents KryptonPanel2 As ComponentFactory.Krypton.Toolkit.KryptonPanel
+    Friend WithEvents btn_marcaLayer As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents Pic_Busy As System.Windows.Forms.PictureBox
+    Friend WithEvents lbl_DurataObj As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents KryptonLabel15 As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lbl_tm As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents KryptonLabel17 As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents btn_UtilityPenne As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btn_Configura As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btn_Nuovo As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btn_Apri As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btn_SalvaJob As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btn_OnOffMacchina As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents SelectFolder As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents KryptonContextMenuItems2 As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItems
+    Friend WithEvents KryptonContextMenuItem2 As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem
+    Friend WithEvents btn_Ingombro As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btn_EseguiContinuo As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents list_Interlock As ComponentFactory.Krypton.Toolkit.KryptonDataGridView
+    Friend WithEvents grp_Interlock As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents KryptonPanel5 As ComponentFactory.Krypton.Toolkit.KryptonPanel
+End Class
