@@ -63,8 +63,7 @@ Public Class TCPclient
         ' 11) and any later bytes are not read.
         ReDim Arr(0 To _cln.Available - 1)
         Try
-            ' Peek copies the waiting bytes without removing them from the socket's queue.
-            _cln.Receive(Arr, _cln.Available, SocketFlags.Peek)
+            _cln.Receive(Arr, _cln.Available, SocketFlags.None)
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

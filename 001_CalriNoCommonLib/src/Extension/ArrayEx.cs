@@ -6,11 +6,8 @@ namespace CalriNo.CommonLib.Extension
 	/// <summary>
 	/// Helper routines for byte arrays.
 	/// </summary>
-	public class ArrayEx
+	public static class ArrayEx
 	{
-		public ArrayEx()
-		{
-		}
 
         /// <summary>
         /// Compare two byte arrays of equal length.
@@ -86,7 +83,7 @@ namespace CalriNo.CommonLib.Extension
         /// <summary>
         /// Length in bytes of a null terminated value in the given encoding.
         /// </summary>
-        public static int ValueLength(byte[] pbCmp, int piCmpStart, int piLength, Encoding poType)
+        public static int ValueLength(this byte[] pbCmp, int piCmpStart, int piLength, Encoding poType)
         {
             // Other encodings use their worst-case byte count per character, e.g. 4 for UTF-8 in
             // .NET, which may not match the real stride.

@@ -74,6 +74,16 @@ namespace CalriNo.CommonLib.General
 
         private object thisLock = new object();
 
+        /// <summary>
+        /// Levels for Log(int, ...): an error is below 0, so it is always written and shown red on
+        /// a console; debug detail is written only when LoggingLevel is 4 or more.
+        /// </summary>
+        public static class LogLevel
+        {
+            public const int Error = -1;
+            public const int Debug = 4;
+        }
+
         private int m_iLoggingLevel = 0;
         private string m_strLogFile = "";
         private bool m_bLogConsole = false;
@@ -205,7 +215,7 @@ namespace CalriNo.CommonLib.General
             // below LoggingLevel. The serial manager counts as a sink for this check, but nothing
             // in this method writes to it.
             if ( piLevel > LoggingLevel || 
-                    ( m_strLogFile.Length == 0 && m_bLogConsole == false && m_oSerialPortsMgr == null) )
+                    ( m_strLogFile.Length == 0 && m_oLog == null && m_bLogConsole == false && m_oSerialPortsMgr == null) )
                 return;
             
             try

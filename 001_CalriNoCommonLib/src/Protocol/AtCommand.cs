@@ -952,6 +952,8 @@ namespace CalriNo.CommonLib.Protocol
 			{
 				case 0x0004:
 					return LECOpcodes.RegisterData;
+				case 0x0005:
+					return LECOpcodes.Interlocks;
 				case 0x0014:
 					return LECOpcodes.LaserSignalOn;
 				case 0x0015:

@@ -38,5 +38,23 @@ namespace CalriNo.CommonLib.Protocol
         protected BaseConfig()
         {
         }
+
+        /// <summary>
+        /// The session handles every document as a BaseConfig; these hand the call to the
+        /// subclass's own reader, writer or byte form, and throw InvalidCastException for a
+        /// subclass that has none.
+        /// </summary>
+        public string ToXML()
+        {
+            return ((IBaseXmlWriter)this).ToXML();
+        }
+        public void FromXML(string pstrData)
+        {
+            ((IBaseXmlReader)this).FromXML(pstrData);
+        }
+        public byte[] ToBytes()
+        {
+            return ((IByteData)this).ToBytes();
+        }
     }
 }

@@ -9,7 +9,8 @@ namespace CalriNo.CommonLib.Protocol
 
 	public enum AbortReason {
       Job, 
-      Terminate};
+      Terminate,
+      Internal};
 
 	/// <summary>
 	/// Explicit value 1111. Each later member counts up by one from it, up to RTTransform2D = 1126.
@@ -38,6 +39,8 @@ namespace CalriNo.CommonLib.Protocol
 		StopAllSequences,
 		Flush,
 		RTTransform2D,
+		// The session's name for Registers (AtPriority maps GetRegisters to Registers).
+		GetRegisters = Registers,
 	};
 
 	[System.Runtime.InteropServices.ComVisible(false)]
@@ -50,6 +53,7 @@ namespace CalriNo.CommonLib.Protocol
 
     // place holder
     RegisterData      = 0x0000004,	// from..
+    Interlocks        = 0x0000005,	// device event: the code in the high word (DeviceEvents) tells what happened
                     
     // LEC applied opcodes
     LaserOn         = 0x03001,		// Laser on.
@@ -230,6 +234,27 @@ namespace CalriNo.CommonLib.Protocol
     DisableSeg			= 0x0ABD2,	// disable broadcast all segments
     EnableSeg			= 0x0ABD3,	// enable broadcast all segments
     StopSeq				= 0x0ABD4,
+    #endregion
+
+    #region Names used by AtJob
+    // AtJob compares these with ==, so each is the member above that does the same work.
+    Opcode_Invalid = Unknown,
+    Op_Jump_Abs = JumpAbs, Op_Mark_Abs = MarkAbs, Op_Jump_Rel = JumpRel, Op_Mark_Rel = MarkRel,
+    Op_Jump_AbsEx = JumpAbsEx, Op_Mark_AbsEx = MarkAbsEx, Op_Jump_RelEx = JumpRelEx, Op_Mark_RelEx = MarkRelEx,
+    Op_Draw_List = OutputDrawList, Op_Wobble_List = SetWobble, Op_Raster_Line = RasterLine, Op_SetPixelMap = SetPixelMap,
+    Op_Mark_ListAbs = MarkListAbs2D, Op_Mark_ListAbsEx = MarkListAbs3D, Op_Jump_ListAbs = JumpListAbs2D, Op_Jump_ListAbsEx = JumpListAbs3D,
+    Op_JumpAndFire_List = JumpAndFireList, Op_SetRasterMode = SetRasterMode, Op_SetRasterParam = SetRasterParams,
+    Op_SetUnits = SetUnits, Op_SetXYCalFactor = SetXYCalFactor, Op_SetZCalFactor = SetZCalFactor, Op_SetMarkStepTime = SetMarkStepTime,
+    Op_SetJumpStepTime = SetJumpStepTime, Op_SetSpeedLimits = SetVectorSpeedParams, Op_SetOrigin = SetOrigin, Op_SetOffset = SetOffset,
+    Op_Goto_Loop = Segment, Op_Begin_Sequence = Sequence, Op_LaserOn_Delay = SetMarkSpeed, Op_LaserOff_Delay = SetJumpSpeed,
+    Op_SetSpinSpeed = SetPMFieldOrientation, Op_Wait_For_Trigger_Ticks = MotfWaitForCount, Op_Wait_For_Trigger = MotfWaitForTrigger,
+    Op_SetMOTFMode = SetMotfMode, Op_SetMotfScale = SetMotfCalFactor, Op_EnableMOTF = EnableMotf,
+    // Commands with no member above: Op_LaserOn/Op_LaserOff open and close a job, the rest are
+    // built or checked by AtJob only. They take the range 0x0E01-0x0E0F.
+    Op_LaserOn = 0x00E01, Op_LaserOff = 0x00E02, Op_External_Start = 0x00E03, Op_FlexLaser_On = 0x00E04,
+    Op_Trigger_Measurement_Start = 0x00E05, Op_DisableMOTF = 0x00E06, Op_SetMatrix = 0x00E07, Op_Loop_End = 0x00E08,
+    Op_SetEndOfList = 0x00E09, Op_StartList_1 = 0x00E0A, Op_Set_Displacement = 0x00E0B, Op_StepXSize = 0x00E0C,
+    Op_StepYSize = 0x00E0D, Op_Enable_OptoRef = 0x00E0E, Op_EnableMOTF_Rel_Ex = 0x00E0F,
     #endregion
 	}
 	#endregion
