@@ -1522,7 +1522,7 @@ namespace CalriNo.LECSession
 				bReadMoreXml = xmlRead.Read();
 			}
 
-			if(null != command)
+			if(null != command && ((AtCommand) oObject[0]).Opcode == LECOpcodes.Op_Goto_Loop)
 			{
 				AtCommand LoopCommand = (AtCommand) oObject[0];
 				// The loop target is computed only after every command of the object has been

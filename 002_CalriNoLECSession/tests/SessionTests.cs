@@ -1,0 +1,213 @@
+using System;
+using System.Collections.Concurrent;
+using System.IO;
+using System.Net;
+using System.Net.Sockets;
+using System.Text;
+using System.Threading;
+using CalriNo.CommonLib.Protocol;
+using Xunit;
+
+namespace CalriNo.LECSession.Tests
+{
+	/// <summary>
+	/// Session against the board stand-in on 127.0.0.1 (FTP on port 21, where Session looks for it).
+	/// </summary>
+	public class SessionTests : IClassFixture<Board>
+	{
+		const uint Wait = 10;
+		const uint Success = Session.Success;
+		const string Job = "<Data type=\"JobData\" rev=\"1.0\"><JumpAbs>10,20</JumpAbs><MarkAbs>300,400</MarkAbs>" +
+			"<WriteDigital>5,0</WriteDigital></Data>";
+		const string LaserConfig = "<Data type=\"LaserConfigData\" rev=\"1.0\"><MaxPulse>1234</MaxPulse></Data>";
+		static readonly int JobFlash = (int)Session.FileDestination.JobFlash;
+
+		private readonly Board m_oBoard;
+
+		public SessionTests(Board poBoard)
+		{
+			m_oBoard = poBoard;
+		}
+
+		private static string Msg(string pstrId)
+		{
+			return "<Data type=\"ServiceData\" rev=\"1.0\"><Msg id=\"" + pstrId + "\"/></Data>";
+		}
+
+		private Session Login()
+		{
+			Session oSession = new Session();
+			Assert.Equal(Success, oSession.loginSession("127.0.0.1", "127.0.0.1", m_oBoard.Port, Wait));
+			return oSession;
+		}
+
+		[Fact]
+		public void LoginOpensFourChannelsAndLogoutSendsTerminate()
+		{
+			int iFrom = m_oBoard.LineCount;
+			Session oSession = Login();
+			Assert.True(oSession.SessionActive);
+			foreach (string strChannel in new[] { "[P stream]", "[P+1 priority]", "[P+2 event]", "[P+3 alive]" })
+				m_oBoard.WaitLog(iFrom, strChannel + " connected");
+			Assert.Equal(Success, oSession.logoutSession(Wait));
+			Assert.False(oSession.SessionActive);
+			m_oBoard.WaitLog(iFrom, "[P+1 priority] opcode=0x00000003 size=8 data=5704000001000000");
+		}
+
+		[Fact]
+		public void StreamJobIsAcknowledgedAndMarked()
+		{
+			int iFrom = m_oBoard.LineCount;
+			Session oSession = Login();
+			BlockingCollection<uint> oEvents = new BlockingCollection<uint>();
+			oSession.OnMessageEvent += (high, low) => oEvents.Add(high);
+			uint uiTime;
+			Assert.Equal(Success, oSession.sendStreamData2(Job, Wait, true, out uiTime));
+			m_oBoard.WaitLog(iFrom, "[P stream] opcode=0x80000004");
+			m_oBoard.WaitLog(iFrom, "job: JumpAbs(10,20", "MarkAbs(300,400", "WriteDigital(5");
+			uint uiEvent;
+			while (oEvents.TryTake(out uiEvent, 5000) && uiEvent != 0x42)
+			{
+			}
+			Assert.Equal(0x42u, uiEvent);
+			oSession.logoutSession(Wait);
+		}
+
+		[Fact]
+		public void InternalAbortIsAcknowledgedMirroredAndEndedByAbortComplete()
+		{
+			int iFrom = m_oBoard.LineCount;
+			Session oSession = Login();
+			ManualResetEvent oComplete = new ManualResetEvent(false);
+			oSession.OnMessageEvent += (high, low) => { if (high == 0x00010005) oComplete.Set(); };
+			AtAbort oAbort = new AtAbort();
+			oAbort.Reason = AbortReason.Internal;
+			Assert.Equal(Success, oSession.sendPriorityData(oAbort));
+			m_oBoard.WaitLog(iFrom, "[P+1 priority] opcode=0x00000003 size=8 data=5704000002000000");
+			m_oBoard.WaitLog(iFrom, "[P stream] opcode=0x00000003 size=8 data=5704000002000000");
+			// Sends are refused while the abort is pending; the AbortComplete event ends that.
+			Assert.True(oComplete.WaitOne(5000));
+			Assert.Equal(Success, oSession.sendStreamData(Job));
+			oSession.logoutSession(Wait);
+		}
+
+		[Fact]
+		public void GetPriorityDataReturnsTheRegistersAsXml()
+		{
+			Session oSession = Login();
+			uint uiTime;
+			Assert.Equal(Success, oSession.sendStreamData2(Job, Wait, true, out uiTime));
+			string strXml;
+			Assert.Equal(Success, oSession.getPriorityData(Msg("GetRegisters"), out strXml, 5));
+			Assert.Contains("<Data type=\"HardwareState\" rev=\"1.0\">", strXml);
+			Assert.Contains("<DIO.OUT>0x5</DIO.OUT>", strXml);
+			Assert.Contains("<AuxIO_DOut>0x5</AuxIO_DOut>", strXml);
+			Assert.Equal(Success, oSession.getPriorityData(Msg("GetRegistersRaw"), out strXml, 5));
+			Assert.Contains("<reg42>327680</reg42>", strXml);
+			oSession.logoutSession(Wait);
+		}
+
+		[Fact]
+		public void FixedDataGoesToTheConfigFolderAndComesBack()
+		{
+			int iFrom = m_oBoard.LineCount;
+			Session oSession = Login();
+			Assert.Equal(Success, oSession.sendFixedData(LaserConfig, Wait));
+			string strFile = Path.Combine(m_oBoard.FtpRoot, "Disk", "LEC", "Config", "LECLaserConfig.xml");
+			Assert.Contains("<MaxPulse>1234</MaxPulse>", File.ReadAllText(strFile, Encoding.Unicode));
+			m_oBoard.WaitLog(iFrom, "Update LECLaserConfig.xml", "bytes)");
+			BaseConfig oData;
+			Assert.Equal(Success, oSession.requestFixedData((int)AtConfigID.LaserConfigID, out oData, Wait));
+			Assert.Equal(1234, ((LaserConfigData)oData).MaxPulseWidth);
+			string strData;
+			Assert.Equal(Session.Error_DataNotFound, oSession.requestFixedData((int)AtConfigID.LaserConfigID, "Missing", out strData, Wait));
+			oSession.logoutSession(Wait);
+		}
+
+		[Fact]
+		public void StoredJobsAreCountedRenamedAndDeleted()
+		{
+			foreach (string strOld in Directory.GetFiles(Path.Combine(m_oBoard.FtpRoot, "Disk", "LEC", "Jobs")))
+				File.Delete(strOld);
+			Session oSession = Login();
+			Assert.Equal(Success, oSession.saveJobData(JobFlash, "First", Job, 0, Wait));
+			Assert.Equal(Success, oSession.saveJobData(JobFlash, "Second", Job, 0, Wait));
+			int iCount;
+			Assert.Equal(Success, oSession.requestJobCount(JobFlash, out iCount));
+			Assert.Equal(2, iCount);
+			Assert.Equal(Success, oSession.manageJobData(JobFlash, "First.wlb", "Third.wlb", Session.jaRENAME, Wait));
+			Assert.Equal(Success, oSession.manageJobData(JobFlash, "Second.wlb", "", Session.jaDELETE, Wait));
+			string strList;
+			Assert.Equal(Success, oSession.requestJobNameList(JobFlash, out iCount, out strList, Wait));
+			Assert.Equal(1, iCount);
+			Assert.Equal("<LECFlashJobList><LEC jobname=\"Third.wlb\" /></LECFlashJobList>", strList);
+			Assert.Equal(Session.Error_PathNotFound, oSession.requestJobCount((int)Session.FileDestination.Config, out iCount));
+			oSession.logoutSession(Wait);
+		}
+
+		[Fact]
+		public void KeepAliveLossRaisesConnectionEventFalse()
+		{
+			using (Board oBoard = Board.Start("--ftp-port", "0", "--alive-replies", "1"))
+			{
+				Session oSession = new Session();
+				oSession.KeepAliveRetryTime = 2;
+				oSession.HeartbeatPeriod = 1;
+				ManualResetEvent oLost = new ManualResetEvent(false);
+				oSession.OnConnectionEvent += (name, connected) => { if (!connected) oLost.Set(); };
+				Assert.Equal(Success, oSession.loginSession("127.0.0.1", "127.0.0.1", oBoard.Port, Wait));
+				Assert.True(oLost.WaitOne(10000));
+				oBoard.WaitLog("[P+3 alive]", "(not answered)");
+				Assert.False(oSession.SessionActive);
+			}
+		}
+
+		[Fact]
+		public void LoginWhereNothingListensIsACommunicationLinkError()
+		{
+			Session oSession = new Session();
+			Assert.Equal(Session.Error_CommunicationLink, oSession.loginSession("127.0.0.1", "127.0.0.1", Board.FreePorts(4), Wait));
+			Assert.False(oSession.SessionActive);
+		}
+
+		[Theory]
+		[InlineData("", 14443)]
+		[InlineData("127.0.0.1", 0)]
+		public void LoginWithoutAddressOrPortIsAnInvalidParameter(string pstrAddress, int piPort)
+		{
+			Assert.Equal(Session.Error_InvalidParameter, new Session().loginSession("127.0.0.1", pstrAddress, piPort, Wait));
+		}
+
+		[Fact]
+		public void SendBeyondFivePendingIsBufferFull()
+		{
+			// A board that takes the connections and never answers, so every send waits for its ack.
+			int iPort = Board.FreePorts(3);
+			TcpListener[] aoSilent = new TcpListener[3];
+			for (int i = 0; i < aoSilent.Length; i++)
+			{
+				aoSilent[i] = new TcpListener(IPAddress.Loopback, iPort + i);
+				aoSilent[i].Start();
+			}
+			Session oSession = new Session();
+			oSession.KeepAliveRetryTime = 0;
+			Assert.Equal(Success, oSession.loginSession("127.0.0.1", "127.0.0.1", iPort, Wait));
+			uint uiAckOpcode = (uint)StreamDataPacketIDs.SendStreamDataWaitForACK;
+			byte[] abyteJob = new byte[16];
+			Thread[] aoPending = new Thread[6];
+			for (int i = 0; i < aoPending.Length; i++)
+			{
+				aoPending[i] = new Thread(() => oSession.sendStreamData(uiAckOpcode, abyteJob, 30));
+				aoPending[i].Start();
+				Thread.Sleep(100);
+			}
+			Assert.Equal(Session.Buffer_Full, oSession.sendStreamData(uiAckOpcode, abyteJob, 30));
+			// Closing the board resets the connections, which ends the waiting sends.
+			foreach (TcpListener oSilent in aoSilent)
+				oSilent.Stop();
+			foreach (Thread oPending in aoPending)
+				Assert.True(oPending.Join(10000));
+			oSession.logoutSession(Wait);
+		}
+	}
+}

@@ -1,0 +1,189 @@
+Imports System.Net
+Imports System.Runtime.CompilerServices
+Imports DS4Core
+
+' Settings, connection, board IO and macros (issues 4 and 8), driven as frm_Conf and frm_main drive
+' DS4Core. Each test points its own thread at a temporary settings file; the board is the stand-in
+' stubs/EC1000/ec1000.py on a free port of 127.0.0.1.
+Public Class ConfigTests
+    Implements IDisposable
+
+    Private ReadOnly _file As String = Path.Combine(Path.GetTempPath(), "ds4config-" & Guid.NewGuid().ToString("N") & ".xml")
+    Private _scheda As Process
+    Private ReadOnly _log As String = _file & ".log"
+    Private ReadOnly _eventi As New List(Of Boolean)
+
+    Public Sub New()
+        DS4Core.DS4Core.FileConfig = _file
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        DS4Core.DS4Core.FileConfig = Nothing
+        If _scheda IsNot Nothing AndAlso Not _scheda.HasExited Then _scheda.Kill()
+        IO.File.Delete(_file)
+        IO.File.Delete(_log)
+    End Sub
+
+    Private Function Laser(Optional ByVal porta As Integer = 0) As DS4Core.DS4Core
+        Dim l As New DS4Core.DS4Core(New PictureBox())
+        AddHandler l.ConnectionEvent, Sub(s)
+                                          SyncLock _eventi
+                                              _eventi.Add(s)
+                                          End SyncLock
+                                      End Sub
+        If porta > 0 Then l.BoardPort = CUInt(porta)
+        Return l
+    End Function
+
+    Private Shared Function PortaLibera() As Integer
+        Dim l As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        PortaLibera = CType(l.LocalEndpoint, IPEndPoint).Port
+        l.Stop()
+    End Function
+
+    ''' <summary>This file's folder (003_Strike/tests).</summary>
+    Private Shared Function Cartella(<CallerFilePath> Optional ByVal qui As String = "") As String
+        Return Path.GetDirectoryName(qui)
+    End Function
+
+    ''' <summary>Starts the stand-in board (no FTP) and returns its port once it listens.</summary>
+    Private Function Scheda() As Integer
+        Dim porta = PortaLibera()
+        Dim py = Path.Combine(Cartella(), "..", "..", "stubs", "EC1000", "ec1000.py")
+        _scheda = Process.Start(New ProcessStartInfo("/usr/bin/python3", $"""{py}"" --port {porta} --ftp-port 0 --log ""{_log}""") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Attendi(Function() IO.File.Exists(_log) AndAlso IO.File.ReadAllText(_log).Contains("listening"))
+        Return porta
+    End Function
+
+    Private Shared Sub Attendi(ByVal condizione As Func(Of Boolean), Optional ByVal secondi As Integer = 10)
+        Dim fine = DateTime.Now.AddSeconds(secondi)
+        Do Until condizione()
+            Assert.True(DateTime.Now < fine, "timed out")
+            Thread.Sleep(50)
+        Loop
+    End Sub
+
+    <Fact>
+    Public Sub ImpostazioniSalvateERiletteDaUnNuovoDS4Core()
+        Dim l = Laser()
+        Assert.Equal("127.0.0.1", l.BoardIP)   ' no file yet: defaults
+        l.BoardPort = 15000 : l.DutyMassimo = 0.8 : l.InvertiZ = True : l.Rotazione = -12.5
+        l.ColoreAssi = Color.FromArgb(10, 20, 30)
+        l.DefaultVelocitaMark = New DS4Velocita(7, 3)
+        l.TriggerDiStart = DS4components.TipoSegnale.LivelloBasso
+        l.MacroDopoJob = "int a = 1;" & vbCrLf & "a++;"
+        l.SaveConfig()
+        Dim n = Laser()
+        Assert.Equal({15000UI, 0.8, True, -12.5}, {n.BoardPort, n.DutyMassimo, n.InvertiZ, n.Rotazione})
+        Assert.Equal(Color.FromArgb(10, 20, 30).ToArgb(), n.ColoreAssi.ToArgb())
+        Assert.Equal({7.0, 3.0}, {n.DefaultVelocitaMark.StepTime, n.DefaultVelocitaMark.StepSize})
+        Assert.Equal(DS4components.TipoSegnale.LivelloBasso, n.TriggerDiStart)
+        Assert.Equal(l.MacroDopoJob, n.MacroDopoJob)
+    End Sub
+
+    ''' <summary>A control of the configuration window (Friend), by name.</summary>
+    Private Shared Function Controllo(ByVal f As frm_Conf, ByVal nome As String) As Object
+        Return GetType(frm_Conf).GetProperty(nome, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+    End Function
+
+    ''' <summary>Opens the window on a new DS4Core as frm_main does, running its Load without showing it.</summary>
+    Private Function Finestra() As frm_Conf
+        Dim f As New frm_Conf(Laser())
+        GetType(Form).GetMethod("OnLoad", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub FinestraSalvaEAllaRiaperturaRilegge()
+        Dim f = Finestra()   ' every default fits its control's range
+        Controllo(f, "num_jumpDelay").Value = 250D
+        Controllo(f, "txt_BoardPort").Text = "15001"
+        Controllo(f, "chk_AbilitaInterlock").Checked = True
+        Controllo(f, "list_MapInput").Rows(3).Cells(1).Value = "EseguiJob"
+        GetType(frm_Conf).GetMethod("SalvaConfig", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, Nothing)
+        Dim g = Finestra()
+        Assert.Equal({250D, "15001", True, "EseguiJob", "StartMark"}, {Controllo(g, "num_jumpDelay").Value, Controllo(g, "txt_BoardPort").Text,
+                     Controllo(g, "chk_AbilitaInterlock").Checked, Controllo(g, "list_MapInput").Rows(3).Cells(1).Value, Controllo(g, "list_MapInput").Rows(9).Cells(1).Value})
+    End Sub
+
+    <Fact>
+    Public Sub IlFileFornitoPuntaAllaSchedaLocaleEIlRestoRestaDiDefault()
+        DS4Core.DS4Core.FileConfig = Path.Combine(Cartella(), "..", "src", "DS4Config.xml")
+        Dim l = Laser()
+        Assert.Equal({"127.0.0.1", "127.0.0.1", "14443", "100"}, {l.LocalIP, l.BoardIP, l.BoardPort.ToString(), l.DefaultJDelay.ToString()})
+    End Sub
+
+    <Fact>
+    Public Sub MappaIngressiSalvataERiletta()
+        Dim l = Laser()
+        Assert.Equal("StartMark", l.GetDS4InputFunction(DS4EC1000InputSignal.StartMark))
+        ' frm_Conf passes the row number as the first argument.
+        l.SetDS4InputName(CType(DS4EC1000InputSignal.user_in2, DS4components.SegnaliInput), DS4components.SegnaliInput.AbortMark)
+        l.SaveConfig()
+        Dim n = Laser()
+        Assert.Equal({"AbortMark", "Nessuno"}, {n.GetDS4InputFunction(DS4EC1000InputSignal.user_in2), n.GetDS4InputFunction(DS4EC1000InputSignal.user_in1)})
+    End Sub
+
+    <Fact>
+    Public Sub BinaryImpaccaGliInterlockComeFrmConf()
+        Dim v = 0
+        Binary.SetBit(v, 4) : Binary.SetBit(v, 1) : Binary.SetBit(v, 0) : Binary.SetBit(v, 1)
+        Assert.Equal(19, v)
+        Assert.Equal({True, False, True}, {Binary.ReadBit(v, 4), Binary.ReadBit(v, 2), Binary.ReadBit(v, 0)})
+    End Sub
+
+    <Fact>
+    Public Sub VelocitaInMmAlSecondoDaStepTimeEStepSize()
+        Dim v As New DS4Velocita(10, 5)
+        Assert.Equal(1000.0, v.Velocita(500), 6)       ' 5 bit / 10 us at 500 bit/mm
+        v.Velocita(500) = 2000
+        Assert.Equal({10.0, 10.0}, {v.StepTime, v.StepSize})
+        Assert.Equal(0.0, New DS4Velocita(0, 5).Velocita(500))
+    End Sub
+
+    <Fact>
+    Public Sub MacroCompilataConErroriOSenza()
+        Dim l = Laser()
+        Dim errata = DS4Compiler.Compile("laser.NonEsiste();", l)
+        Assert.Contains(errata.Errors.Cast(Of CodeDom.Compiler.CompilerError)(), Function(e) Not e.IsWarning AndAlso e.ErrorText.Contains("NonEsiste"))
+        Assert.False(DS4Compiler.Compile("laser.UserName = ""ok"";", l).Errors.HasErrors)
+    End Sub
+
+    <Fact>
+    Public Sub ConnettiSenzaSchedaEseguePrimaConnessioneENonDopo()
+        Dim l = Laser(PortaLibera())
+        l.MacroPrimaConnessione = "laser.UserName = ""prima"";"
+        l.MacroDopoConnessione = "laser.PassWord = ""dopo"";"
+        l.Connetti()
+        Assert.Equal({False}, _eventi)
+        Assert.Equal({"prima", ""}, {l.UserName, l.PassWord})
+    End Sub
+
+    <Fact>
+    Public Sub SchedaRiceveConfigEUsciteERiportaLaPerdita()
+        Dim l = Laser(Scheda())
+        l.MacroDopoConnessione = "laser.PassWord = ""dopo"";"
+        l.Connetti()
+        Assert.Equal({True}, _eventi)
+        Assert.Equal("dopo", l.PassWord)
+        ' Interlocks 1 and 3 enabled; delays and speeds as the stream job carries them.
+        l.InterlockConfig = &B10101 : l.DefaultLaserOnDelay = -20 : l.DefaultPipelineDelay = 300
+        l.InviaConfigDefault()
+        Attendi(Function() IO.File.ReadAllText(_log).Contains("SetInterlockEnable 0x5"))
+        Dim log = IO.File.ReadAllText(_log)
+        Assert.Contains("SetLaserOnDelay(-20)", log)
+        Assert.Contains("SetLaserPipelineDelay(300)", log)
+        Assert.Contains("SetMarkSpeed(10,5)", log)
+        l.StartRefreshIO()
+        l.SetEC1000Output(DS4EC1000OutputSignal.user_out2, True)
+        Attendi(Function() l.GetEC1000Input(DS4EC1000InputSignal.user_out2))
+        Assert.Equal({False, True, False, True, False}, {l.GetEC1000Input(DS4EC1000InputSignal.user_out1), l.GetEC1000Input(DS4EC1000InputSignal.Interlock1),
+                     l.GetEC1000Input(DS4EC1000InputSignal.Interlock2), l.GetEC1000Input(DS4EC1000InputSignal.Interlock3), l.GetEC1000Input(DS4EC1000InputSignal.Err)})
+        l.StopRefreshIO()
+        _scheda.Kill()
+        Attendi(Function() _eventi.Count = 2, 20)
+        Assert.False(_eventi(1))
+    End Sub
+
+End Class
