@@ -8,13 +8,10 @@ namespace CalriNo.CommonLib.Protocol
 	/// Admin configuration blocks: the settings inside the Data element are kept as read and
 	/// written back unchanged.
 	/// </summary>
-	public class AdminConfigData : BaseConfig, IBaseXmlReader, IBaseXmlWriter
+	public class AdminConfigData : ContentConfigReader, IBaseXmlWriter
 	{
 		private string m_strDefaultFileName = "AdminConfig.xml";
 		private string m_strType = "AdminConfigData";
-		private string m_strVersion = "1.0";
-
-		protected string m_strContent = "";
 
 		public AdminConfigData()
 		{
@@ -28,24 +25,8 @@ namespace CalriNo.CommonLib.Protocol
 		{
 			get { return m_strType; }
 		}
-		public override string Version
-		{
-			get { return m_strVersion; }
-		}
 
 		// Public method
-		/// <summary>
-		/// Data of another type throws FormatException.
-		/// </summary>
-		public void FromXML(StreamReader poData)
-		{
-			m_strContent = XmlHelper.ReadDataContent(poData, Type);
-		}
-		public void FromXML(string pstrData)
-		{
-			m_strContent = XmlHelper.ReadDataContent(new StringReader(pstrData), Type);
-		}
-
 		public string ToXML()
 		{
 			return XmlHelper.ToXML(this, 0, false);
