@@ -1,5 +1,3 @@
-Imports System.Net
-Imports System.Runtime.CompilerServices
 Imports DS4Core
 
 ' Settings, connection, board IO and macros (issues 4 and 8), driven as frm_Conf and frm_main drive
@@ -35,34 +33,12 @@ Public Class ConfigTests
         Return l
     End Function
 
-    Private Shared Function PortaLibera() As Integer
-        Dim l As New Sockets.TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        PortaLibera = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-    End Function
-
-    ''' <summary>This file's folder (003_Strike/tests).</summary>
-    Private Shared Function Cartella(<CallerFilePath> Optional ByVal qui As String = "") As String
-        Return Path.GetDirectoryName(qui)
-    End Function
-
     ''' <summary>Starts the stand-in board (no FTP) and returns its port once it listens.</summary>
     Private Function Scheda() As Integer
         Dim porta = PortaLibera()
-        Dim py = Path.Combine(Cartella(), "..", "..", "stubs", "EC1000", "ec1000.py")
-        _scheda = Process.Start(New ProcessStartInfo("/usr/bin/python3", $"""{py}"" --port {porta} --ftp-port 0 --log ""{_log}""") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Attendi(Function() IO.File.Exists(_log) AndAlso IO.File.ReadAllText(_log).Contains("listening"))
+        _scheda = AvviaScheda(porta, _log)
         Return porta
     End Function
-
-    Private Shared Sub Attendi(ByVal condizione As Func(Of Boolean), Optional ByVal secondi As Integer = 10)
-        Dim fine = DateTime.Now.AddSeconds(secondi)
-        Do Until condizione()
-            Assert.True(DateTime.Now < fine, "timed out")
-            Thread.Sleep(50)
-        Loop
-    End Sub
 
     <Fact>
     Public Sub ImpostazioniSalvateERiletteDaUnNuovoDS4Core()

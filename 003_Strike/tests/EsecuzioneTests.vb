@@ -1,5 +1,3 @@
-Imports System.Net
-Imports System.Runtime.CompilerServices
 Imports DS4Core
 
 ' Marking on the board (issue 7), driven as frm_main drives DS4Core, against the stand-in board
@@ -19,11 +17,7 @@ Public Class EsecuzioneTests
         Directory.CreateDirectory(_dir)
         DS4Core.DS4Core.FileConfig = Path.Combine(_dir, "config.xml")
         Dim porta = PortaLibera()
-        Dim py = Path.Combine(Cartella(), "..", "..", "stubs", "EC1000", "ec1000.py")
-        _scheda = Process.Start(New ProcessStartInfo("/usr/bin/python3", $"""{py}"" --port {porta} --ftp-port 0 --log ""{_log}""") With {
-            .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardInput = True})
-        _scheda.BeginOutputReadLine()
-        Attendi(Function() File.Exists(_log) AndAlso Log().Contains("listening"))
+        _scheda = AvviaScheda(porta, _log)
         _laser = New DS4Core.DS4Core(New PictureBox()) With {.BoardPort = CUInt(porta)}
         AddHandler _laser.Wait, Sub(m) Evento("Wait")
         AddHandler _laser.CambiatoStatoBusy, Sub(s) Evento("Busy " & s)
@@ -53,34 +47,13 @@ Public Class EsecuzioneTests
     End Function
 
     Private Function Log() As String
-        Using s As New FileStream(_log, FileMode.Open, FileAccess.Read, FileShare.ReadWrite), r As New StreamReader(s)
-            Return r.ReadToEnd()
-        End Using
+        Return LeggiLog(_log)
     End Function
 
     ''' <summary>The stream jobs the board logged, oldest first.</summary>
     Private Function Job() As String()
         Return Log().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(r) r.Contains("[P stream] job: ")).ToArray()
     End Function
-
-    Private Shared Function PortaLibera() As Integer
-        Dim l As New Sockets.TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        PortaLibera = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-    End Function
-
-    Private Shared Function Cartella(<CallerFilePath> Optional ByVal qui As String = "") As String
-        Return Path.GetDirectoryName(qui)
-    End Function
-
-    Private Shared Sub Attendi(ByVal condizione As Func(Of Boolean), Optional ByVal secondi As Integer = 10)
-        Dim fine = DateTime.Now.AddSeconds(secondi)
-        Do Until condizione()
-            Assert.True(DateTime.Now < fine, "timed out")
-            Thread.Sleep(50)
-        Loop
-    End Sub
 
     ''' <summary>A 10 x 10 mm square in HPGL: SP1 draws the bottom and right sides, SP2 the left one.</summary>
     Private Function Quadrato() As DS4obj

@@ -1,0 +1,45 @@
+Imports System.Net
+Imports System.Runtime.CompilerServices
+
+' Shared by the test classes: the stand-in board (stubs/EC1000/ec1000.py) on a free port of
+' 127.0.0.1, without FTP, and waiting for a condition.
+Friend Module SchedaDiProva
+
+    Friend Function PortaLibera() As Integer
+        Dim l As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        PortaLibera = CType(l.LocalEndpoint, IPEndPoint).Port
+        l.Stop()
+    End Function
+
+    ''' <summary>This file's folder (003_Strike/tests).</summary>
+    Friend Function Cartella(<CallerFilePath> Optional ByVal qui As String = "") As String
+        Return Path.GetDirectoryName(qui)
+    End Function
+
+    ''' <summary>Starts the board on porta..porta+3, logging to log, and returns once it listens.</summary>
+    Friend Function AvviaScheda(ByVal porta As Integer, ByVal log As String) As Process
+        Dim py = Path.Combine(Cartella(), "..", "..", "stubs", "EC1000", "ec1000.py")
+        Dim p = Process.Start(New ProcessStartInfo("/usr/bin/python3", $"""{py}"" --port {porta} --ftp-port 0 --log ""{log}""") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardInput = True})
+        p.BeginOutputReadLine()
+        Attendi(Function() File.Exists(log) AndAlso LeggiLog(log).Contains("listening"))
+        Return p
+    End Function
+
+    ''' <summary>The board's log so far (it is still writing it).</summary>
+    Friend Function LeggiLog(ByVal log As String) As String
+        Using s As New FileStream(log, FileMode.Open, FileAccess.Read, FileShare.ReadWrite), r As New StreamReader(s)
+            Return r.ReadToEnd()
+        End Using
+    End Function
+
+    Friend Sub Attendi(ByVal condizione As Func(Of Boolean), Optional ByVal secondi As Integer = 10)
+        Dim fine = DateTime.Now.AddSeconds(secondi)
+        Do Until condizione()
+            Assert.True(DateTime.Now < fine, "timed out")
+            Thread.Sleep(50)
+        Loop
+    End Sub
+
+End Module
