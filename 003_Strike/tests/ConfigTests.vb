@@ -154,8 +154,12 @@ Public Class ConfigTests
         l.StartRefreshIO()
         l.SetEC1000Output(DS4EC1000OutputSignal.user_out2, True)
         Attendi(Function() l.GetEC1000Input(DS4EC1000InputSignal.user_out2))
-        Assert.Equal({False, True, False, True, False}, {l.GetEC1000Input(DS4EC1000InputSignal.user_out1), l.GetEC1000Input(DS4EC1000InputSignal.Interlock1),
-                     l.GetEC1000Input(DS4EC1000InputSignal.Interlock2), l.GetEC1000Input(DS4EC1000InputSignal.Interlock3), l.GetEC1000Input(DS4EC1000InputSignal.Err)})
+        ' An interlock that opens on the board shows in the next read.
+        _scheda.StandardInput.WriteLine("interlock 3")
+        _scheda.StandardInput.Flush()
+        Attendi(Function() l.GetEC1000Input(DS4EC1000InputSignal.Interlock3))
+        Assert.Equal({False, False, False}, {l.GetEC1000Input(DS4EC1000InputSignal.user_out1), l.GetEC1000Input(DS4EC1000InputSignal.Interlock1),
+                     l.GetEC1000Input(DS4EC1000InputSignal.Err)})
         l.StopRefreshIO()
         _scheda.Kill()
         Attendi(Function() _eventi.Count = 2, 20)

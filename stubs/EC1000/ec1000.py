@@ -15,10 +15,12 @@ was marked.
 
 Registers (44 u32 values, register numbers as Session names them in its HardwareState XML):
   30 LaserPower  bits 0-15: last SetLaserPower value
-  33 DIO         bits 0-3 inputs 0-3, bits 6-9 interlock flags (last SetInterlockEnable), bits 10-13 outputs 0-3,
+  33 DIO         bits 0-3 inputs 0-3, bits 6-9 open interlocks 1-4, bits 10-13 outputs 0-3,
                  bit 14 laser power on (LaserSignalOn / LaserSignalOff)
   42 AuxIO       bits 0-15 inputs, bits 16-31 outputs (last WriteDigital value)
-Inputs stay 0 (nothing drives them). GetRegisters is answered with a type-3 event (high = selector << 16 | 3,
+Inputs stay 0 (nothing drives them). Nothing drives the interlocks either: a line "interlock N" (N = 1..4) on
+standard input (read when it is not a terminal) opens interlock N, reported as a ServerEvents.Interlock event
+(high = 9021, low = bit N-1). GetRegisters is answered with a type-3 event (high = selector << 16 | 3,
 low = count, then the values). Events: BeginJob (0x41) and EndJob (0x42, low = command count) around each
 stream job; after an Abort (not Terminate) AbortComplete, an Interlocks event: high = 1 << 16 | 5.
 
@@ -26,7 +28,7 @@ Run: /usr/bin/python3 stubs/EC1000/ec1000.py [--port 14443] [--ftp-port 21] [--f
      (env EC1000_PORT / EC1000_FTP_PORT too; --ftp-port 0 runs without FTP;
       --alive-replies N answers only the first N keep-alive packets, to try a lost link)
 """
-import argparse, logging, os, shutil, signal, socket, socketserver, struct, tempfile, threading, time
+import argparse, logging, os, shutil, signal, socket, socketserver, struct, sys, tempfile, threading, time
 
 HOST = "127.0.0.1"
 FTP_USER, FTP_PASSWORD = "EC1000_1_4_2", "FTP_PASSWORD_PLACEHOLDER"   # Session.cs strUsername/strPassword
@@ -38,6 +40,7 @@ ABORT_REASONS = {0: "Job", 1: "Terminate", 2: "Internal"}
 ABORT_INTERNAL = 2
 EV_REGISTERS, EV_BEGIN_JOB, EV_END_JOB = 0x0003, 0x0041, 0x0042
 EV_INTERLOCKS, ABORT_COMPLETE = 0x0005, 0x0001   # wire opcode of LECOpcodes.Interlocks, DeviceEvents.AbortComplete
+EV_INTERLOCK = 9021                              # ServerEvents.Interlock
 REG_COUNT, REG_POWER, REG_DIO, REG_AUX = 44, 30, 33, 42
 PRIORITY = {1111: "Abort", 1112: "Alive", 1113: "Adjust", 1114: "Run", 1115: "Update", 1116: "Suspend",
             1117: "Resume", 1118: "GetRegisters", 1119: "SetInterlockEnable", 1120: "Offsets", 1121: "Transform",
@@ -82,7 +85,8 @@ LISTS = {0x1401: ("OutputDrawList", lambda w: 1 + 4 * w[0]),
          0x5404: ("MarkListAbs2D", lambda w: 3 + 2 * (w[1] | w[2] << 16)),
          0x5403: ("JumpListAbs3D", lambda w: 3 + 4 * (w[1] | w[2] << 16)),
          0x5405: ("MarkListAbs3D", lambda w: 3 + 4 * (w[1] | w[2] << 16)),
-         0x4144: ("JumpAndFireList", None), 0x1105: ("SetWobble", None), 0xD107: ("RasterLine", None)}
+         0xD107: ("RasterLine", lambda w: 9 + 2 * (w[7] | w[8] << 16)),
+         0x4144: ("JumpAndFireList", None), 0x1105: ("SetWobble", None)}
 
 log_file = None
 log_lock = threading.Lock()
@@ -132,13 +136,13 @@ def decode_job(data):
         name, size = entry if isinstance(entry, tuple) else (entry, 4)
         if op in LISTS:
             name, words = LISTS[op]
-            head = struct.unpack_from("<%dh" % min(3, (len(data) - pos - 2) // 2), data, pos + 2)
-            if words is None or len(head) < 3:
+            head = struct.unpack_from("<%dh" % min(9, (len(data) - pos - 2) // 2), data, pos + 2)
+            if words is None or len(head) < (9 if op == 0xD107 else 3):
                 cmds.append((op, (), "%s ... (%d bytes not decoded)" % (name, len(data) - pos)))
                 break
             size = 2 + 2 * words([h & 0xFFFF for h in head])
         params = struct.unpack_from("<%dh" % (max(0, min(size, len(data) - pos) - 2) // 2), data, pos + 2)
-        if size >= 130:
+        if size >= 130 and op not in LISTS:
             text = "%s(%r)" % (name, data[pos + 2:pos + 130].split(b"\0")[0].decode("ascii", "replace"))
         else:
             p = list(params)
@@ -230,13 +234,13 @@ class Board:
             log(channel, "GetRegisters selector=%d" % (words[0] if words else -1))
             if sock is not None:
                 self.send_registers(words[0] if words else 0)
-        elif pid == 1119:
-            log(channel, "SetInterlockEnable %s" % " ".join("0x%X" % w for w in words))
-            if sock is not None and words:
-                with self.lock:
-                    self.interlocks = words[0]
         else:
             log(channel, "%s %s" % (name, " ".join("0x%X" % w for w in words)))
+
+    def open_interlock(self, n):
+        with self.lock:
+            self.interlocks |= 1 << n - 1
+        self.send_events((EV_INTERLOCK, 1 << n - 1))
 
     def update_files(self, data):
         """AtUpdate: id, u32 info length + info, then u32 length + name for each file (in /Disk/LEC/Config)."""
@@ -349,6 +353,13 @@ def start_ftp(port, root):
     return server
 
 
+def read_console():
+    for line in sys.stdin:
+        word = line.split()
+        if len(word) == 2 and word[0] == "interlock" and word[1] in ("1", "2", "3", "4"):
+            BOARD.open_interlock(int(word[1]))
+
+
 def main():
     global BOARD, FTP_ROOT, log_file
     ap = argparse.ArgumentParser(description="EC-1000 board stand-in on 127.0.0.1")
@@ -375,6 +386,8 @@ def main():
         except OSError as e:
             log("board", "cannot serve FTP on port %d: %s" % (args.ftp_port, e))
             raise SystemExit(1)
+    if not sys.stdin.isatty():
+        threading.Thread(target=read_console, daemon=True).start()
     log("board", "listening on %s ports %d-%d%s" % (HOST, args.port, args.port + 3,
         ", FTP port %d serving %s" % (args.ftp_port, FTP_ROOT) if FTP_ROOT else ", no FTP"))
     done = threading.Event()
@@ -387,49 +400,6 @@ def main():
     if FTP_ROOT and not args.ftp_root:
         shutil.rmtree(FTP_ROOT, ignore_errors=True)
     log("board", "stopped")
-
-
-# ---- Additions for DS4Core's marking (003_Strike DS4Core.Esecuzione.vb) ----
-# RasterLine: 9 head words (x, y, z, length lo/hi, mark delay, format, record count lo/hi), then two
-# words per record. The board's decoder stops at a RasterLine; it is decoded here and the rest resumed.
-# An interlock that opens is reported as a ServerEvents.Interlock event (high = 9021, low = bit n-1 for
-# interlock n). Nothing drives interlocks here, so a line "interlock N" (N = 1..4) on standard input
-# opens one; standard input is read only when it is not a terminal.
-import sys
-
-EV_INTERLOCK = 9021
-_decode_job = decode_job
-
-
-def decode_job(data):
-    cmds = []
-    while True:
-        part = _decode_job(data)
-        if not part or part[-1][0] != 0xD107:
-            return cmds + part
-        pos = sum(2 + 2 * len(c[1]) for c in part[:-1])
-        if len(data) - pos < 20:
-            return cmds + part
-        head = struct.unpack_from("<9H", data, pos + 2)
-        size = 20 + 4 * (head[7] | head[8] << 16)
-        params = struct.unpack_from("<%dh" % ((min(size, len(data) - pos) - 2) // 2), data, pos + 2)
-        p = list(params)
-        while len(p) > 2 and p[-1] == 0:
-            p.pop()
-        cmds += part[:-1] + [(0xD107, params, "RasterLine(%s)" % ",".join(map(str, p)))]
-        data = data[pos + size:]
-
-
-def read_console():
-    for line in sys.stdin:
-        word = line.split()
-        if len(word) == 2 and word[0] == "interlock" and word[1] in ("1", "2", "3", "4") and BOARD:
-            BOARD.send_events((EV_INTERLOCK, 1 << int(word[1]) - 1))
-
-
-if __name__ == "__main__" and not sys.stdin.isatty():
-    threading.Thread(target=read_console, daemon=True).start()
-# ---- end of the additions for DS4Core's marking ----
 
 
 BOARD, FTP_ROOT = None, None
