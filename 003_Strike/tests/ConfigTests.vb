@@ -91,30 +91,15 @@ Public Class ConfigTests
     End Sub
 
     <Fact>
-    Public Sub MappaIngressiSalvataERiletta()
-        Dim l = Laser()
-        Assert.Equal("StartMark", l.GetDS4InputFunction(DS4EC1000InputSignal.StartMark))
-        ' frm_Conf passes the row number as the first argument.
-        l.SetDS4InputName(CType(DS4EC1000InputSignal.user_in2, DS4components.SegnaliInput), DS4components.SegnaliInput.AbortMark)
-        l.SaveConfig()
-        Dim n = Laser()
-        Assert.Equal({"AbortMark", "Nessuno"}, {n.GetDS4InputFunction(DS4EC1000InputSignal.user_in2), n.GetDS4InputFunction(DS4EC1000InputSignal.user_in1)})
-    End Sub
-
-    <Fact>
-    Public Sub BinaryImpaccaGliInterlockComeFrmConf()
+    Public Sub BinaryEVelocita_RegoleDiFrmConf()
         Dim v = 0
         Binary.SetBit(v, 4) : Binary.SetBit(v, 1) : Binary.SetBit(v, 0) : Binary.SetBit(v, 1)
         Assert.Equal(19, v)
         Assert.Equal({True, False, True}, {Binary.ReadBit(v, 4), Binary.ReadBit(v, 2), Binary.ReadBit(v, 0)})
-    End Sub
-
-    <Fact>
-    Public Sub VelocitaInMmAlSecondoDaStepTimeEStepSize()
-        Dim v As New DS4Velocita(10, 5)
-        Assert.Equal(1000.0, v.Velocita(500), 6)       ' 5 bit / 10 us at 500 bit/mm
-        v.Velocita(500) = 2000
-        Assert.Equal({10.0, 10.0}, {v.StepTime, v.StepSize})
+        Dim s As New DS4Velocita(10, 5)
+        Assert.Equal(1000.0, s.Velocita(500), 6)       ' 5 bit / 10 us at 500 bit/mm
+        s.Velocita(500) = 2000
+        Assert.Equal({10.0, 10.0}, {s.StepTime, s.StepSize})
         Assert.Equal(0.0, New DS4Velocita(0, 5).Velocita(500))
     End Sub
 

@@ -78,6 +78,10 @@ Public Class JobTests
         Assert.Equal(255, CInt(o.Immagine.GetPixel(1, 0).R))
         Assert.Equal(51, CInt(o.Immagine.GetPixel(2, 0).B))
         Assert.Equal(48 * 24 * 1 / 1000000.0, o.TM(), 9)
+        ' BigBmp: one image object too.
+        l.NuovoOggetto(Png(), TipoOggetto.BigBmp)
+        Assert.Equal(TipoOggetto.BigBmp, l.Tipo(1))
+        Assert.IsType(Of DS4Raster)(l.GetObjSelected())
     End Sub
 
     <Fact>
@@ -100,14 +104,6 @@ Public Class JobTests
         o.Penna(1).Abilitata = False
         l.Ripetizioni(0) = 2
         Assert.Equal(2 * 30 / l.DefaultVelocitaMark.Velocita(l.Kmm2BitXY), o.TM(), 9)
-    End Sub
-
-    <Fact>
-    Public Sub NuovoOggetto_BigBmp_OneRasterObject()
-        Dim l = Laser()
-        l.NuovoOggetto(Png(), TipoOggetto.BigBmp)
-        Assert.Equal(TipoOggetto.BigBmp, l.Tipo(0))
-        Assert.IsType(Of DS4Raster)(l.GetObjSelected())
     End Sub
 
     <Fact>

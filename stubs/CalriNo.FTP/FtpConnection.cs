@@ -131,44 +131,36 @@ namespace CalriNo.FTP
 			return m_aoListing;
 		}
 
-		public bool MakeDir(string pstrPath)
+		public void MakeDir(string pstrPath)
 		{
 			try
 			{
-				return m_oClient.CreateDirectory(pstrPath);
+				m_oClient.CreateDirectory(pstrPath);
 			}
 			catch (Exception)
 			{
-				return false;
 			}
 		}
 
-		/// <summary>
-		/// False when there is no such file.
-		/// </summary>
-		public bool Delete(string pstrPath)
+		public void Delete(string pstrPath)
 		{
 			try
 			{
 				m_oClient.DeleteFile(pstrPath);
-				return true;
 			}
 			catch (Exception)
 			{
-				return false;
 			}
 		}
 
-		public bool Rename(string pstrPath, string pstrNewPath)
+		public void Rename(string pstrPath, string pstrNewPath)
 		{
 			try
 			{
 				m_oClient.Rename(pstrPath, pstrNewPath);
-				return true;
 			}
 			catch (Exception)
 			{
-				return false;
 			}
 		}
 

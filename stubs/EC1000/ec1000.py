@@ -170,7 +170,7 @@ class Board:
         self.lock = threading.Lock()
         self.regs = [0] * REG_COUNT
         self.regs[1] = 0x00010200              # FpgaConfig / AuxIO_ID, any fixed value
-        self.inputs = self.outputs = self.interlocks = self.power = self.laser_power = 0
+        self.outputs = self.interlocks = self.power = self.laser_power = 0
         self.events = []
         self.alive_replies = alive_replies
         self.alive_count = 0
@@ -178,9 +178,8 @@ class Board:
     def update_registers(self):
         r = self.regs
         r[REG_POWER] = self.laser_power & 0xFFFF
-        r[REG_DIO] = ((self.inputs & 0xF) | (self.interlocks & 0xF) << 6 | (self.outputs & 0xF) << 10
-                      | (self.power & 1) << 14)
-        r[REG_AUX] = (self.inputs & 0xFFFF) | (self.outputs & 0xFFFF) << 16
+        r[REG_DIO] = (self.interlocks & 0xF) << 6 | (self.outputs & 0xF) << 10 | (self.power & 1) << 14
+        r[REG_AUX] = (self.outputs & 0xFFFF) << 16
 
     def send_events(self, *events, extra=b""):
         """events: (high, low) pairs; extra bytes follow the last event (register values)."""

@@ -27,11 +27,7 @@ namespace CalriNo.CommonLib.Protocol
 
 		public byte[] ToBytes()
 		{
-			byte[] bytes = new byte[12];
-			Array.Copy(BitConverter.GetBytes(ID), 0, bytes, 0, 4);
-			Array.Copy(BitConverter.GetBytes(Enable ? 1 : 0), 0, bytes, 4, 4);
-			Array.Copy(BitConverter.GetBytes(RetryTime), 0, bytes, 8, 4);
-			return bytes;
+			return ServiceMsg.ToBytes(ID, BitConverter.GetBytes(Enable ? 1 : 0), BitConverter.GetBytes(RetryTime));
 		}
 	}
 }

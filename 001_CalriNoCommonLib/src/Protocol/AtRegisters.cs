@@ -15,10 +15,7 @@ namespace CalriNo.CommonLib.Protocol
 
 		public byte[] ToBytes()
 		{
-			byte[] bytes = new byte[8];
-			Array.Copy(BitConverter.GetBytes(ID), 0, bytes, 0, 4);
-			Array.Copy(BitConverter.GetBytes((UInt32)RegisterValue), 0, bytes, 4, 4);
-			return bytes;
+			return ServiceMsg.ToBytes(ID, BitConverter.GetBytes((UInt32)RegisterValue));
 		}
 
 		/// <summary>

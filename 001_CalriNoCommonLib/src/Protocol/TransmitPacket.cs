@@ -7,7 +7,7 @@ namespace CalriNo.CommonLib.Protocol
 	/// <summary>
 	/// One packet on any of the session channels: a 20-byte header, then DataSize bytes of data.
 	/// Header: the 4-char tag TransmitIdentify, Address and RequestAddress (4 bytes each, IPv4 in
-	/// network order), then Opcode and DataSize (uint32, little-endian).
+	/// network order), then Opcode and DataSize (uint32 in BitConverter's byte order).
 	/// </summary>
 	public class TransmitPacket : BasePacket
 	{
@@ -38,8 +38,8 @@ namespace CalriNo.CommonLib.Protocol
 			Address = new IPAddress(abyteAddress);
 			Array.Copy(pbyteHeader, 8, abyteAddress, 0, 4);
 			RequestAddress = new IPAddress(abyteAddress);
-			Opcode = ToUInt32(pbyteHeader, 12);
-			DataSize = ToUInt32(pbyteHeader, 16);
+			Opcode = BitConverter.ToUInt32(pbyteHeader, 12);
+			DataSize = BitConverter.ToUInt32(pbyteHeader, 16);
 		}
 		#endregion
 
@@ -53,24 +53,10 @@ namespace CalriNo.CommonLib.Protocol
 			Encoding.ASCII.GetBytes(TransmitIdentify, 0, 4, abyteBuffer, 0);
 			Array.Copy(Address.GetAddressBytes(), 0, abyteBuffer, 4, 4);
 			Array.Copy(RequestAddress.GetAddressBytes(), 0, abyteBuffer, 8, 4);
-			FromUInt32(Opcode, abyteBuffer, 12);
-			FromUInt32(DataSize, abyteBuffer, 16);
+			Array.Copy(BitConverter.GetBytes(Opcode), 0, abyteBuffer, 12, 4);
+			Array.Copy(BitConverter.GetBytes(DataSize), 0, abyteBuffer, 16, 4);
 			Array.Copy(Data, 0, abyteBuffer, FixedPacketSize, Data.Length);
 			return abyteBuffer;
-		}
-		#endregion
-
-		#region private methods
-		// Little-endian whatever the machine's byte order.
-		private static UInt32 ToUInt32(byte[] pbyteData, int piIndex)
-		{
-			return (UInt32)(pbyteData[piIndex] | (pbyteData[piIndex + 1] << 8) |
-				(pbyteData[piIndex + 2] << 16) | (pbyteData[piIndex + 3] << 24));
-		}
-		private static void FromUInt32(UInt32 puiValue, byte[] pbyteData, int piIndex)
-		{
-			for (int i = 0; i < 4; i++)
-				pbyteData[piIndex + i] = (byte)(puiValue >> (8 * i));
 		}
 		#endregion
 	}

@@ -46,6 +46,7 @@ Namespace Global.DS4Core
         ''' <summary>Bit n = DS4EC1000InputSignal n, as the last register read found it.</summary>
         Private _statoIO As Integer
         Private _erroreIO As Boolean
+        ''' <summary>A job runs on the board from its BeginJob event to its EndJob event.</summary>
         Private _jobAttivo As Boolean
         ''' <summary>Output word last written to the board: bit n = user_out n+1.</summary>
         Private _uscite As Integer
@@ -84,7 +85,9 @@ Namespace Global.DS4Core
             End Using
         End Sub
 
+        ''' <summary>A value as the settings and job files keep it (numbers in invariant, round-trip form).</summary>
         Private Shared Function Testo(ByVal v As Object) As String
+            If TypeOf v Is Double Then Return Xml.XmlConvert.ToString(CDbl(v))
             If TypeOf v Is Color Then Return ColorTranslator.ToHtml(v)
             If TypeOf v Is DS4Velocita Then Return String.Format(Globalization.CultureInfo.InvariantCulture, "{0};{1}", v.StepTime, v.StepSize)
             Return Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)
@@ -130,12 +133,6 @@ Namespace Global.DS4Core
             EseguiMacro(MacroPrimaDisconnessione)
             RaiseEvent ConnectionEvent(False)
             EseguiMacro(MacroDopoDisconnessione)
-        End Sub
-
-        ''' <summary>A job runs on the board from its BeginJob event to its EndJob event.</summary>
-        Private Sub _session_OnMessageEvent(ByVal alto As UInteger, ByVal basso As UInteger) Handles _session.OnMessageEvent
-            If (alto And &HFFFF) = LECOpcodes.BeginJob Then _jobAttivo = True
-            If (alto And &HFFFF) = LECOpcodes.EndJob Then _jobAttivo = False
         End Sub
 
         ''' <summary>
@@ -207,15 +204,21 @@ Namespace Global.DS4Core
         ''' board does not answer.
         ''' </summary>
         Private Sub LeggiRegistri()
-            Dim xml As String = ""
-            _erroreIO = Not _session.SessionActive OrElse _session.getPriorityData(MsgRegistri, xml, TimeoutScheda) <> Session.Success OrElse xml = ""
+            Dim r = Registri()
+            _erroreIO = r Is Nothing
             If _erroreIO Then Return
-            Dim registri = XElement.Parse(xml)
-            Dim campo = Function(nome As String) Convert.ToInt32(registri.Element(nome).Value, 16)
+            Dim campo = Function(nome As String) Convert.ToInt32(r.Element(nome).Value, 16)
             Dim stato = (campo("DIO.Interlock") And &HF) Or (campo("AuxIO_DIn") And &H1F) << 4 Or (campo("DIO.OUT") And &HF) << 14
             If Binary.ReadBit(campo("DIO.IN"), 0) Then Binary.SetBit(stato, DS4EC1000InputSignal.StartMark)
             _statoIO = stato
         End Sub
+
+        ''' <summary>The board's registers by name, Nothing when it does not answer.</summary>
+        Private Function Registri() As XElement
+            Dim xml As String = ""
+            If Not _session.SessionActive OrElse _session.getPriorityData(MsgRegistri, xml, TimeoutScheda) <> Session.Success OrElse xml = "" Then Return Nothing
+            Return XElement.Parse(xml)
+        End Function
 
         Public Function GetEC1000Input(ByVal segnale As DS4EC1000InputSignal) As Boolean
             Select Case segnale

@@ -101,17 +101,13 @@ Namespace Global.DS4Core
             Dim angoli As New List(Of Short())
             If _objSel > -1 AndAlso _objSel < Oggetti.Count Then
                 Dim o = Oggetti(_objSel)
-                For Each k In {New PointF(-1, -1), New PointF(1, -1), New PointF(1, 1), New PointF(-1, 1)}
-                    angoli.Add(InBit(o, k.X * o.Larghezza / 2, k.Y * o.Altezza / 2))
-                Next
+                angoli.AddRange(AngoliCampo(o).Select(Function(p) InBitCampo(p(0), p(1), o.PosZ)))
             Else
                 Dim punti = _layers.SelectMany(Function(l) l.Oggetti).SelectMany(Function(o) AngoliCampo(o)).ToList()
                 If punti.Count = 0 Then Return
-                Dim x0 = punti.Min(Function(p) p.X), x1 = punti.Max(Function(p) p.X)
-                Dim y0 = punti.Min(Function(p) p.Y), y1 = punti.Max(Function(p) p.Y)
-                For Each p In {New PointF(x0, y0), New PointF(x1, y0), New PointF(x1, y1), New PointF(x0, y1)}
-                    angoli.Add(InBitCampo(p.X, p.Y, 0))
-                Next
+                Dim x0 = punti.Min(Function(p) p(0)), x1 = punti.Max(Function(p) p(0))
+                Dim y0 = punti.Min(Function(p) p(1)), y1 = punti.Max(Function(p) p(1))
+                angoli.AddRange({InBitCampo(x0, y0, 0), InBitCampo(x1, y0, 0), InBitCampo(x1, y1, 0), InBitCampo(x0, y1, 0)})
             End If
             angoli.Add(angoli(0))
             Dim c As New AtObject()
@@ -147,9 +143,7 @@ Namespace Global.DS4Core
         ''' board sets on LaserSignalOn and clears on LaserSignalOff. False when not connected.
         ''' </summary>
         Public Function PowerSupply() As Boolean
-            Dim xml As String = ""
-            If Not _session.SessionActive OrElse _session.getPriorityData(MsgRegistri, xml, TimeoutScheda) <> Session.Success OrElse xml = "" Then Return False
-            Dim dio = XElement.Parse(xml).Element("DIO")
+            Dim dio = Registri()?.Element("DIO")
             Return dio IsNot Nothing AndAlso (Convert.ToUInt32(dio.Value, 16) And &H4000UI) <> 0
         End Function
 
@@ -174,10 +168,16 @@ Namespace Global.DS4Core
             _session.sendStreamData(CUInt(StreamDataPacketIDs.SendStreamDataWaitForACK), job.ToBytes(), TimeoutScheda)
         End Sub
 
-        ''' <summary>The board's events: EndJob ends a packet's wait, Interlock (mask of interlocks 1-4 in the low word) is told to the forms.</summary>
+        ''' <summary>
+        ''' The board's events: BeginJob and EndJob bound a running job, EndJob ends a packet's wait,
+        ''' Interlock (mask of interlocks 1-4 in the low word) is told to the forms.
+        ''' </summary>
         Private Sub EventoScheda(ByVal alto As UInteger, ByVal basso As UInteger) Handles _session.OnMessageEvent
             Select Case CInt(alto And &HFFFFUI)
+                Case LECOpcodes.BeginJob
+                    _jobAttivo = True
                 Case LECOpcodes.EndJob
+                    _jobAttivo = False
                     SyncLock _lockFine
                         _jobFiniti += 1
                         Monitor.PulseAll(_lockFine)
@@ -214,7 +214,7 @@ Namespace Global.DS4Core
 
         ''' <summary>The form writes the label without Invoke, so the event goes to the UI thread.</summary>
         Private Sub TempoEsecuzione(ByVal d As TimeSpan)
-            If _pic IsNot Nothing AndAlso _pic.IsHandleCreated AndAlso _pic.InvokeRequired Then
+            If _pic.InvokeRequired Then
                 _pic.BeginInvoke(New Action(Sub() RaiseEvent UltimoTempoEsecuzione(d)))
             Else
                 RaiseEvent UltimoTempoEsecuzione(d)
@@ -356,7 +356,7 @@ Namespace Global.DS4Core
             c.Add(New AtCommand(LECOpcodes.SetVariPolyDelayFlag, If(DefaultVariPolygonDelay, 1S, 0S)))
             c.Add(New AtCommand(LECOpcodes.SetVariJumpDelay, Parola16(DefaultVariJumpMinimumDelay), Parola16(DefaultVariJumpLengthLimit * Kmm2BitXY)))
             c.Add(New AtCommand(LECOpcodes.SetLaserTiming, Parola16(DefaultLaserTick)))
-            c.Add(New AtCommand(LECOpcodes.SetLaserOnDelay, Parola16(DefaultLaserOnDelay)))
+            c.Add(New AtCommand(LECOpcodes.SetLaserOnDelay, Coordinata(DefaultLaserOnDelay)))
             c.Add(New AtCommand(LECOpcodes.SetLaserOffDelay, Parola16(DefaultLaserOffDelay)))
             c.Add(New AtCommand(LECOpcodes.SetLaserEnableDelay, Parola16(DefaultLaserEnableDelay)))
             c.Add(New AtCommand(LECOpcodes.SetLaserEnableTimeout, Parola16(DefaultLaserEnableTimeout)))
@@ -382,9 +382,6 @@ Namespace Global.DS4Core
 
         ''' <summary>Each stroke: a jump to its first point and marks to the others.</summary>
         Private Sub Vettori(ByVal c As AtObject, ByVal o As DS4obj)
-            Dim e = o.Estensione
-            Dim sx = If(e.Width = 0, 0, o.Larghezza / e.Width), sy = If(e.Height = 0, 0, o.Altezza / e.Height)
-            Dim cx = e.X + e.Width / 2, cy = e.Y + e.Height / 2
             Dim attuale As DS4Penna = Nothing
             For Each t In o.Tratti
                 Dim p = o.Penne(t.Penna)
@@ -392,7 +389,8 @@ Namespace Global.DS4Core
                 If p IsNot attuale Then ImpostaPenna(c, p)
                 attuale = p
                 For k = 0 To t.Punti.Count - 1
-                    Dim b = InBit(o, (t.Punti(k).X - cx) * sx, (t.Punti(k).Y - cy) * sy)
+                    Dim q = o.PuntoMm(t.Punti(k))
+                    Dim b = InBit(o, q.X, q.Y)
                     c.Add(New AtCommand(If(k = 0, LECOpcodes.JumpAbs, LECOpcodes.MarkAbs), b(0), b(1), b(2)))
                     ' A stroke of one point is a dot.
                     If t.Punti.Count = 1 Then c.Add(New AtCommand(LECOpcodes.MarkAbs, b(0), b(1), b(2)))
@@ -495,8 +493,14 @@ Namespace Global.DS4Core
 
         ''' <summary>A point of object o (mm from its centre, before its rotation) in board bits.</summary>
         Private Function InBit(ByVal o As DS4obj, ByVal x As Double, ByVal y As Double) As Short()
+            Dim p = NelCampo(o, x, y)
+            Return InBitCampo(p(0), p(1), o.PosZ)
+        End Function
+
+        ''' <summary>A point of object o (mm from its centre, before its rotation) in field mm {x, y}.</summary>
+        Private Shared Function NelCampo(ByVal o As DS4obj, ByVal x As Double, ByVal y As Double) As Double()
             Dim a = o.Rotazione * Math.PI / 180
-            Return InBitCampo(o.PosX + x * Math.Cos(a) - y * Math.Sin(a), o.PosY + x * Math.Sin(a) + y * Math.Cos(a), o.PosZ)
+            Return {o.PosX + x * Math.Cos(a) - y * Math.Sin(a), o.PosY + x * Math.Sin(a) + y * Math.Cos(a)}
         End Function
 
         ''' <summary>
@@ -512,14 +516,12 @@ Namespace Global.DS4Core
         End Function
 
         ''' <summary>The corners of an object's rotated box in field mm.</summary>
-        Private Shared Function AngoliCampo(ByVal o As DS4obj) As IEnumerable(Of PointF)
-            Dim a = o.Rotazione * Math.PI / 180
+        Private Shared Function AngoliCampo(ByVal o As DS4obj) As IEnumerable(Of Double())
             Return {New PointF(-1, -1), New PointF(1, -1), New PointF(1, 1), New PointF(-1, 1)}.Select(
-                Function(k) New PointF(CSng(o.PosX + k.X * o.Larghezza / 2 * Math.Cos(a) - k.Y * o.Altezza / 2 * Math.Sin(a)),
-                                       CSng(o.PosY + k.X * o.Larghezza / 2 * Math.Sin(a) + k.Y * o.Altezza / 2 * Math.Cos(a))))
+                Function(k) NelCampo(o, k.X * o.Larghezza / 2, k.Y * o.Altezza / 2))
         End Function
 
-        ''' <summary>A coordinate in bits, kept inside the signed 16-bit range of JumpAbs/MarkAbs.</summary>
+        ''' <summary>A signed command word (a coordinate in bits, the laser-on delay), kept inside the 16-bit range.</summary>
         Private Shared Function Coordinata(ByVal v As Double) As Short
             Return CShort(Math.Max(-32768, Math.Min(32767, Math.Round(v))))
         End Function

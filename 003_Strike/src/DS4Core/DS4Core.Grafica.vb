@@ -77,11 +77,9 @@ Namespace Global.DS4Core
                         g.DrawImage(r.Immagine, {box(0), box(1), box(3)}, New RectangleF(0, 0, r.Immagine.Width, r.Immagine.Height), GraphicsUnit.Pixel, ia)
                     End Using
                 Else
-                    ' Strokes: Estensione (Y up) onto the box.
-                    Dim e = o.Estensione
-                    Dim kx = If(e.Width = 0, 0, o.Larghezza / e.Width), ky = If(e.Height = 0, 0, o.Altezza / e.Height)
+                    ' Strokes: PuntoMm is Y up, this frame Y down.
                     For Each t In o.Tratti
-                        Dim p = t.Punti.Select(Function(q) New PointF(CSng((q.X - e.X) * kx - l), CSng(a - (q.Y - e.Y) * ky))).ToArray()
+                        Dim p = t.Punti.Select(Function(q) o.PuntoMm(q)).Select(Function(q) New PointF(q.X, -q.Y)).ToArray()
                         m.TransformPoints(p)
                         Using pn As New Pen(CType(o.Penne(t.Penna).Immagine, Bitmap).GetPixel(0, 0))
                             g.DrawLines(pn, p)

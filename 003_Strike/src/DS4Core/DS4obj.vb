@@ -65,9 +65,10 @@ Namespace Global.DS4Core
         ''' strokes at the jump speed, times Ripetizioni. Disabled pens are not marked.
         ''' </summary>
         Public Overridable Function TM() As Double
-            Dim sx = If(Estensione.Width = 0, 0, Larghezza / Estensione.Width)
-            Dim sy = If(Estensione.Height = 0, 0, Altezza / Estensione.Height)
-            Dim mm = Function(a As PointF, b As PointF) Math.Sqrt(((b.X - a.X) * sx) ^ 2 + ((b.Y - a.Y) * sy) ^ 2)
+            Dim mm = Function(a As PointF, b As PointF)
+                         Dim p = PuntoMm(a), q = PuntoMm(b)
+                         Return Math.Sqrt((q.X - p.X) ^ 2 + (q.Y - p.Y) ^ 2)
+                     End Function
             Dim t As Double = 0
             Dim ultimo = Tratti(0).Punti(0)
             For Each tr In Tratti
@@ -79,6 +80,16 @@ Namespace Global.DS4Core
                 ultimo = tr.Punti(tr.Punti.Count - 1)
             Next
             Return t * Ripetizioni
+        End Function
+
+        ''' <summary>
+        ''' A stroke point in mm from the object's centre, before its rotation (Y up): Estensione mapped
+        ''' onto the Larghezza x Altezza box.
+        ''' </summary>
+        Friend Function PuntoMm(ByVal p As PointF) As PointF
+            Dim e = Estensione
+            Return New PointF(CSng(If(e.Width = 0, 0, (p.X - e.X - e.Width / 2) * Larghezza / e.Width)),
+                              CSng(If(e.Height = 0, 0, (p.Y - e.Y - e.Height / 2) * Altezza / e.Height)))
         End Function
 
         ''' <summary>Sets Estensione to the rectangle the strokes span.</summary>
