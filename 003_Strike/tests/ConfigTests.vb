@@ -100,6 +100,8 @@ Public Class ConfigTests
         Assert.Equal(1000.0, s.Velocita(500), 6)       ' 5 bit / 10 us at 500 bit/mm
         s.Velocita(500) = 2000
         Assert.Equal({10.0, 10.0}, {s.StepTime, s.StepSize})
+        s.Velocita(500) = 40                            ' whole words: 1 bit / 50 us, not 0.2 bit / 10 us
+        Assert.Equal({50.0, 1.0}, {s.StepTime, s.StepSize})
         Assert.Equal(0.0, New DS4Velocita(0, 5).Velocita(500))
     End Sub
 

@@ -71,14 +71,14 @@ Public Class EsecuzioneTests
         _laser.BarraBufferCircolare(barra)
         Dim o = Quadrato()
         o.Penna(0).Potenza = 40
-        o.Penna(0).VelocitaMark.Velocita(_laser.Kmm2BitXY) = 2000     ' 10 bits every 10 us at 500 bit/mm
+        o.Penna(0).VelocitaMark.Velocita(_laser.Kmm2BitXY) = 700      ' 7 bits every 20 us at 500 bit/mm
         o.Penna(1).Abilitata = False
         _laser.DefaultLaserOnDelay = -20
         _laser.EseguiOggetto(_laser.ObjectSelected)
         Dim j = Job().Single()
         Assert.Contains("SetLaserOnDelay(-20)", j)
         ' (0,0) is at (0,-10) mm = (0,-5000) bits; the second mark's corner takes the polygon delay.
-        Assert.Contains("SetLaserPower(4000) SetLaserPulse(0,50,0,25) SetMarkSpeed(10,10) JumpAbs(0,-5000,0,0,0,100) " &
+        Assert.Contains("SetLaserPower(4000) SetLaserPulse(0,50,0,25) SetMarkSpeed(20,7) JumpAbs(0,-5000,0,0,0,100) " &
                         "MarkAbs(5000,-5000,0,5000,0,50) MarkAbs(5000,0,0,5000,0,100)", j)
         Assert.Contains("JumpAbs x1, MarkAbs x2", j)
         Assert.Equal("Wait,Busy True,Busy False,FinishWait,Tempo", Eventi())
