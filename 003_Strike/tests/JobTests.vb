@@ -78,8 +78,12 @@ Public Class JobTests
         Assert.Equal(255, CInt(o.Immagine.GetPixel(1, 0).R))
         Assert.Equal(51, CInt(o.Immagine.GetPixel(2, 0).B))
         Assert.Equal(48 * 24 * 1 / 1000000.0, o.TM(), 9)
-        ' BigBmp: one image object too.
-        l.NuovoOggetto(Png(), TipoOggetto.BigBmp)
+        ' BigBmp: one image object too, also from a TIFF.
+        Dim tif = Path.Combine(_dir, "logo.tif")
+        Using b As New Bitmap(Png())
+            b.Save(tif, Imaging.ImageFormat.Tiff)
+        End Using
+        l.NuovoOggetto(tif, TipoOggetto.BigBmp)
         Assert.Equal(TipoOggetto.BigBmp, l.Tipo(1))
         Assert.IsType(Of DS4Raster)(l.GetObjSelected())
     End Sub
@@ -147,6 +151,8 @@ Public Class JobTests
         l.RiscalaDimensioneObj(0, 50)
         Assert.Equal({12.7, 0.5}, {l.Larghezza(0, mm), l.Altezza(0, mm)})
         l.RidimensionaDaDPIObj(0, 48, 24)
+        Assert.Equal({25.4, 25.4}, {l.Larghezza(0, mm), l.Altezza(0, mm)})
+        l.RidimensionaDaDPIObj(0, 0, 24)
         Assert.Equal({25.4, 25.4}, {l.Larghezza(0, mm), l.Altezza(0, mm)})
         Assert.True(o.Riscala(96, 48, Drawing2D.InterpolationMode.Bilinear))
         Assert.Equal({96, 48}, {o.Immagine.Width, o.Immagine.Height})
