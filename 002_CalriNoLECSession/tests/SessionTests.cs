@@ -78,6 +78,8 @@ namespace CalriNo.LECSession.Tests
 		{
 			int iFrom = m_oBoard.LineCount;
 			Session oSession = Login();
+			// The board tells an event only to the event channels it has taken so far.
+			m_oBoard.WaitLog(iFrom, "[P+2 event] connected");
 			ManualResetEvent oComplete = new ManualResetEvent(false);
 			oSession.OnMessageEvent += (high, low) => { if (high == 0x00010005) oComplete.Set(); };
 			AtAbort oAbort = new AtAbort();

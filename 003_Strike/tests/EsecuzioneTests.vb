@@ -26,6 +26,8 @@ Public Class EsecuzioneTests
         AddHandler _laser.AbortIntervenuto, Sub() Evento("Abort")
         AddHandler _laser.InterlockIntervenuto, Sub(n) Evento(n)
         _laser.Connetti()
+        ' The board tells an event only to the event channels it has taken so far.
+        Attendi(Function() Log().Contains("[P+2 event] connected"))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -151,11 +153,54 @@ Public Class EsecuzioneTests
 
     <Fact>
     Public Sub InterlockDellaSchedaArrivaAlleForm()
-        ' The board tells an event only to the event channels it has taken so far.
-        Attendi(Function() Log().Contains("[P+2 event] connected"))
-        _scheda.StandardInput.WriteLine("interlock 2")
-        _scheda.StandardInput.Flush()
+        Console("interlock 2")
         Attendi(Function() Eventi().Contains("Interlock2"))
+    End Sub
+
+    ''' <summary>A line on the board's console.</summary>
+    Private Sub Console(ByVal riga As String)
+        _scheda.StandardInput.WriteLine(riga)
+        _scheda.StandardInput.Flush()
+    End Sub
+
+    <Fact>
+    Public Sub IngressiDellaScheda_StartDelCicloContinuoEAbort()
+        Quadrato()
+        _laser.ModalitaStart = DS4components.ModoStart.EsternoContinuo
+        _laser.SetDS4InputName(CType(DS4EC1000InputSignal.user_in0, DS4components.SegnaliInput), DS4components.SegnaliInput.AbortMark)
+        Thread.Sleep(300)
+        Console("input 9 1")
+        Attendi(Function() Job().Length >= 2)
+        Console("input 4 1")
+        Attendi(Function() Eventi().Contains("FinishWait"))
+        Assert.Contains("Abort", Eventi())
+        Dim n = Job().Length
+        Thread.Sleep(300)
+        Assert.Equal(n, Job().Length)
+    End Sub
+
+    <Fact>
+    Public Sub IngressiDellaScheda_ManualeFronteDiscesaELivelloAlto()
+        Quadrato()
+        Console("input 9 1")
+        Thread.Sleep(400)
+        Assert.Empty(Job())
+        Console("input 9 0")
+        _laser.ModalitaStart = DS4components.ModoStart.Esterno
+        _laser.TriggerDiStart = DS4components.TipoSegnale.FronteDiscesa
+        Thread.Sleep(300)
+        Console("input 9 1")
+        Thread.Sleep(400)
+        Assert.Empty(Job())
+        Console("input 9 0")
+        Attendi(Function() Job().Length = 1)
+        Thread.Sleep(400)
+        Assert.Single(Job())
+        ' A held level marks again after each run.
+        _laser.TriggerDiStart = DS4components.TipoSegnale.LivelloAlto
+        Console("input 9 1")
+        Attendi(Function() Job().Length >= 3)
+        Console("input 9 0")
     End Sub
 
 End Class

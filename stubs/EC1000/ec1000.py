@@ -18,9 +18,10 @@ Registers (44 u32 values, register numbers as Session names them in its Hardware
   33 DIO         bits 0-3 inputs 0-3, bits 6-9 open interlocks 1-4, bits 10-13 outputs 0-3,
                  bit 14 laser power on (LaserSignalOn / LaserSignalOff)
   42 AuxIO       bits 0-15 inputs, bits 16-31 outputs (last WriteDigital value)
-Inputs stay 0 (nothing drives them). Nothing drives the interlocks either: a line "interlock N" (N = 1..4) on
-standard input (read when it is not a terminal) opens interlock N, reported as a ServerEvents.Interlock event
-(high = 9021, low = bit N-1). GetRegisters is answered with a type-3 event (high = selector << 16 | 3,
+Nothing drives the inputs or the interlocks but lines on standard input (read when it is not a terminal):
+"interlock N" (N = 1..4) opens interlock N, reported as a ServerEvents.Interlock event (high = 9021, low =
+bit N-1); "input N 0|1" sets the input that Strike reads as input N (0-9): 0-3 the interlock bits, 4-8
+AuxIO inputs 0-4, 9 DIO input 0. GetRegisters is answered with a type-3 event (high = selector << 16 | 3,
 low = count, then the values). Events: BeginJob (0x41) and EndJob (0x42, low = command count) around each
 stream job; after an Abort (not Terminate) AbortComplete, an Interlocks event: high = 1 << 16 | 5.
 
@@ -170,7 +171,7 @@ class Board:
         self.lock = threading.Lock()
         self.regs = [0] * REG_COUNT
         self.regs[1] = 0x00010200              # FpgaConfig / AuxIO_ID, any fixed value
-        self.outputs = self.interlocks = self.power = self.laser_power = 0
+        self.outputs = self.interlocks = self.power = self.laser_power = self.inputs = self.aux_inputs = 0
         self.events = []
         self.alive_replies = alive_replies
         self.alive_count = 0
@@ -178,8 +179,8 @@ class Board:
     def update_registers(self):
         r = self.regs
         r[REG_POWER] = self.laser_power & 0xFFFF
-        r[REG_DIO] = (self.interlocks & 0xF) << 6 | (self.outputs & 0xF) << 10 | (self.power & 1) << 14
-        r[REG_AUX] = (self.outputs & 0xFFFF) << 16
+        r[REG_DIO] = self.inputs & 0xF | (self.interlocks & 0xF) << 6 | (self.outputs & 0xF) << 10 | (self.power & 1) << 14
+        r[REG_AUX] = (self.outputs & 0xFFFF) << 16 | self.aux_inputs & 0xFFFF
 
     def send_events(self, *events, extra=b""):
         """events: (high, low) pairs; extra bytes follow the last event (register values)."""
@@ -240,6 +241,13 @@ class Board:
         with self.lock:
             self.interlocks |= 1 << n - 1
         self.send_events((EV_INTERLOCK, 1 << n - 1))
+
+    def set_input(self, n, on):
+        """Input n as Strike numbers them: interlock bits 0-3, AuxIO inputs 0-4, DIO input 0."""
+        field, bit = ("interlocks", n) if n < 4 else ("aux_inputs", n - 4) if n < 9 else ("inputs", 0)
+        with self.lock:
+            setattr(self, field, getattr(self, field) & ~(1 << bit) | on << bit)
+        log("board", "input %d = %d" % (n, on))
 
     def update_files(self, data):
         """AtUpdate: id, u32 info length + info, then u32 length + name for each file (in /Disk/LEC/Config)."""
@@ -357,6 +365,8 @@ def read_console():
         word = line.split()
         if len(word) == 2 and word[0] == "interlock" and word[1] in ("1", "2", "3", "4"):
             BOARD.open_interlock(int(word[1]))
+        elif len(word) == 3 and word[0] == "input" and word[1] in tuple("0123456789") and word[2] in ("0", "1"):
+            BOARD.set_input(int(word[1]), int(word[2]))
 
 
 def main():

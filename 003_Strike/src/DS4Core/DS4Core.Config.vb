@@ -50,6 +50,9 @@ Namespace Global.DS4Core
         Private _jobAttivo As Boolean
         ''' <summary>Output word last written to the board: bit n = user_out n+1.</summary>
         Private _uscite As Integer
+        ''' <summary>The inputs' watch (ControlloIngressi) and the last start it made.</summary>
+        Private _thrIngressi, _avvio As Threading.Thread
+        Private ReadOnly _lockRegistri As New Object()
         ''' <summary>Compiled macros by text (Nothing when the text does not compile).</summary>
         Private Shared _macro As New Dictionary(Of String, Reflection.MethodInfo)
 
@@ -124,6 +127,10 @@ Namespace Global.DS4Core
             EseguiMacro(MacroPrimaConnessione)
             Dim connesso = _session.loginSession(LocalIP, BoardIP, CInt(BoardPort), UserName, PassWord, TimeoutScheda) = Session.Success
             RaiseEvent ConnectionEvent(connesso)
+            If connesso AndAlso (_thrIngressi Is Nothing OrElse Not _thrIngressi.IsAlive) Then
+                _thrIngressi = New Threading.Thread(AddressOf ControlloIngressi) With {.IsBackground = True}
+                _thrIngressi.Start()
+            End If
             If connesso Then EseguiMacro(MacroDopoConnessione)
         End Sub
 
@@ -216,7 +223,10 @@ Namespace Global.DS4Core
         ''' <summary>The board's registers by name, Nothing when it does not answer.</summary>
         Private Function Registri() As XElement
             Dim xml As String = ""
-            If Not _session.SessionActive OrElse _session.getPriorityData(MsgRegistri, xml, TimeoutScheda) <> Session.Success OrElse xml = "" Then Return Nothing
+            ' One read at a time: the session keeps a single answer for them.
+            SyncLock _lockRegistri
+                If Not _session.SessionActive OrElse _session.getPriorityData(MsgRegistri, xml, TimeoutScheda) <> Session.Success OrElse xml = "" Then Return Nothing
+            End SyncLock
             Return XElement.Parse(xml)
         End Function
 
@@ -247,6 +257,84 @@ Namespace Global.DS4Core
         ''' <summary>ingresso is the input's number (0-9), given as a SegnaliInput by the form.</summary>
         Public Sub SetDS4InputName(ByVal ingresso As DS4components.SegnaliInput, ByVal funzione As DS4components.SegnaliInput)
             _funzioniIngressi(ingresso) = funzione
+        End Sub
+
+        ''' <summary>
+        ''' While the session is connected, reads the board's inputs every 100 ms, as long as one of
+        ''' them has a function that can act, and hands each change to Ingresso.
+        ''' </summary>
+        Private Sub ControlloIngressi()
+            Dim prima = -1
+            Do While _session.SessionActive
+                Threading.Thread.Sleep(100)
+                If Not Enumerable.Range(0, 10).Any(AddressOf FunzioneAttiva) Then
+                    prima = -1
+                    Continue Do
+                End If
+                Try
+                    LeggiRegistri()
+                Catch ex As Exception
+                    ' The session closed during the read; the loop ends with it.
+                    Continue Do
+                End Try
+                If _erroreIO Then Continue Do
+                Dim ora = _statoIO
+                If prima = -1 Then prima = ora
+                For n = 0 To 9
+                    If FunzioneAttiva(n) Then Ingresso(_funzioniIngressi(n), Binary.ReadBit(prima, n), Binary.ReadBit(ora, n))
+                Next
+                prima = ora
+            Loop
+        End Sub
+
+        ''' <summary>Input n has a function, and StartMark counts only when ModalitaStart is not Manuale.</summary>
+        Private Function FunzioneAttiva(ByVal n As Integer) As Boolean
+            Dim f = _funzioniIngressi(n)
+            Return f <> DS4components.SegnaliInput.Nessuno AndAlso (f <> DS4components.SegnaliInput.StartMark OrElse ModalitaStart <> DS4components.ModoStart.Manuale)
+        End Function
+
+        ''' <summary>
+        ''' An input with function f was prima and is now ora. StartMark marks the whole job, once
+        ''' (Esterno) or as the continuous cycle (EsternoContinuo), at the moment TriggerDiStart
+        ''' names, a level whenever no marking runs; a start while one runs is ignored. The other
+        ''' functions run when the input goes from 0 to 1. The work runs on its own thread, so the
+        ''' inputs are still watched meanwhile.
+        ''' </summary>
+        Private Sub Ingresso(ByVal f As DS4components.SegnaliInput, ByVal prima As Boolean, ByVal ora As Boolean)
+            Dim lavoro As Action = Nothing
+            If f = DS4components.SegnaliInput.StartMark Then
+                Dim avvia As Boolean
+                Select Case TriggerDiStart
+                    Case DS4components.TipoSegnale.FronteSalita : avvia = ora And Not prima
+                    Case DS4components.TipoSegnale.FronteDiscesa : avvia = prima And Not ora
+                    Case DS4components.TipoSegnale.LivelloAlto : avvia = ora
+                    Case DS4components.TipoSegnale.LivelloBasso : avvia = Not ora
+                End Select
+                If Not avvia OrElse _inEsecuzione <> 0 OrElse (_avvio IsNot Nothing AndAlso _avvio.IsAlive) Then Return
+                lavoro = If(ModalitaStart = DS4components.ModoStart.Esterno, New Action(AddressOf EseguiJob), AddressOf EseguiJobContinuo)
+            ElseIf ora And Not prima Then
+                Select Case f
+                    Case DS4components.SegnaliInput.AbortMark : lavoro = AddressOf AbortEsecuzione
+                    Case DS4components.SegnaliInput.Ingombro : lavoro = AddressOf Ingombro
+                    Case DS4components.SegnaliInput.EseguiJob : lavoro = AddressOf EseguiJob
+                    Case DS4components.SegnaliInput.EseguiLayer : lavoro = Sub() EseguiLayer(LayerSelected)
+                    Case DS4components.SegnaliInput.EseguiOggetto : lavoro = Sub() EseguiOggetto(ObjectSelected)
+                    Case DS4components.SegnaliInput.AccendiMacchina : lavoro = AddressOf AccendiMacchina
+                    Case DS4components.SegnaliInput.SpegniMacchina : lavoro = AddressOf SpegniMacchina
+                End Select
+            End If
+            If lavoro Is Nothing Then Return
+            Dim t As New Threading.Thread(
+                Sub()
+                    Try
+                        lavoro()
+                    Catch ex As Exception
+                        ' No form waits for this thread, as for EseguiJobContinuo.
+                        Trace.WriteLine("Ingresso " & f.ToString() & ": " & ex.Message)
+                    End Try
+                End Sub) With {.IsBackground = True}
+            If f = DS4components.SegnaliInput.StartMark Then _avvio = t
+            t.Start()
         End Sub
 
     End Class
