@@ -3,11 +3,30 @@
 using System;
 using System.Drawing;
 using System.Globalization;
+using System.Reflection;
 using System.Windows.Forms;
 
 namespace ComponentFactory.Krypton.Toolkit
 {
-	public class KryptonDataGridView : DataGridView { }
+	public class KryptonDataGridView : DataGridView
+	{
+		protected override DataGridViewColumnCollection CreateColumnsInstance() { return new ColumnCollection(this); }
+
+		/// <summary>
+		/// Mono's Clear empties the columns before it clears the rows, and clearing the rows leaves
+		/// the current cell and clears the selection by column index, which then fails; so the rows go first.
+		/// </summary>
+		private class ColumnCollection : DataGridViewColumnCollection
+		{
+			public ColumnCollection(DataGridView grid) : base(grid) { }
+
+			public override void Clear()
+			{
+				DataGridView.Rows.Clear();
+				base.Clear();
+			}
+		}
+	}
 
 	public class KryptonDataGridViewTextBoxColumn : DataGridViewTextBoxColumn { }
 
@@ -73,12 +92,14 @@ namespace ComponentFactory.Krypton.Toolkit
 			ctl.Visible = true;
 		}
 
-		/// <summary>Mono's base cell leaves the editing control on the grid when editing ends, so it is hidden here.</summary>
+		/// <summary>
+		/// Mono's base cell leaves its editing control as the grid's EditingControl when editing ends, and a check box
+		/// cell edited next takes its value from that control and cannot commit; so it is dropped, as Mono's text box cell does.
+		/// </summary>
 		public override void DetachEditingControl()
 		{
 			base.DetachEditingControl();
-			Control ctl = DataGridView?.EditingControl;
-			if (ctl != null) ctl.Visible = false;
+			typeof(DataGridView).GetProperty("EditingControlInternal", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(DataGridView, null);
 		}
 
 		protected override void Paint(Graphics graphics, Rectangle clipBounds, Rectangle cellBounds, int rowIndex, DataGridViewElementStates cellState,
