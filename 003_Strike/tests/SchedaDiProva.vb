@@ -5,11 +5,23 @@ Imports System.Runtime.CompilerServices
 ' 127.0.0.1, without FTP, and waiting for a condition.
 Friend Module SchedaDiProva
 
+    ''' <summary>A port p of 127.0.0.1 free with p+1..p+3, the board's four ports.</summary>
     Friend Function PortaLibera() As Integer
-        Dim l As New Sockets.TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        PortaLibera = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
+        Do
+            Dim l As New Sockets.TcpListener(IPAddress.Loopback, 0)
+            l.Start()
+            PortaLibera = CType(l.LocalEndpoint, IPEndPoint).Port
+            l.Stop()
+            Try
+                For n = 0 To 3
+                    l = New Sockets.TcpListener(IPAddress.Loopback, PortaLibera + n)
+                    l.Start()
+                    l.Stop()
+                Next
+                Return PortaLibera
+            Catch ex As Sockets.SocketException
+            End Try
+        Loop
     End Function
 
     ''' <summary>This file's folder (003_Strike/tests).</summary>
