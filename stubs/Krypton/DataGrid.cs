@@ -160,9 +160,23 @@ namespace ComponentFactory.Krypton.Toolkit
 			return !dataGridViewWantsInputKey;
 		}
 
+		private bool m_selectAll;
+
+		/// <summary>
+		/// Mono focuses the control after this and loses the selection, then hands on the key that
+		/// started editing; so the text is selected again at the first key and that key replaces it.
+		/// </summary>
 		public void PrepareEditingControlForEdit(bool selectAll)
 		{
+			m_selectAll = selectAll;
 			if (selectAll) Select(0, Text.Length);
+		}
+
+		protected override void OnKeyPress(KeyPressEventArgs e)
+		{
+			if (m_selectAll) Select(0, Text.Length);
+			m_selectAll = false;
+			base.OnKeyPress(e);
 		}
 
 		protected override void OnTextChanged(EventArgs e)
