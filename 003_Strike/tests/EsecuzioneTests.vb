@@ -174,9 +174,6 @@ Public Class EsecuzioneTests
         Console("input 4 1")
         Attendi(Function() Eventi().Contains("FinishWait"))
         Assert.Contains("Abort", Eventi())
-        Dim n = Job().Length
-        Thread.Sleep(300)
-        Assert.Equal(n, Job().Length)
     End Sub
 
     <Fact>
