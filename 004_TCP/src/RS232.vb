@@ -63,7 +63,7 @@ Public Class TCPclient
         ' 11) and any later bytes are not read.
         ReDim Arr(0 To _cln.Available - 1)
         Try
-            _cln.Receive(Arr, _cln.Available, SocketFlags.None)
+            _cln.Receive(Arr, Arr.Length, SocketFlags.None)
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

@@ -61,6 +61,25 @@ Public Class TCPTests
         ' the first answer must be consumed, not read again by the next exchange
         Assert.Equal("OK:STOP@", Ask(cln, "STOP@"))
         Assert.Equal("STOP@", Preso(q))
+        ' bytes that keep arriving while an answer is read are read, not lost to an error
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Dim cln2 As New TCPclient("127.0.0.1", CType(l.LocalEndpoint, IPEndPoint).Port)
+        cln2.Connect()
+        Using s = l.AcceptSocket()
+            l.Stop()
+            s.NoDelay = True
+            Dim fatto = False
+            Task.Run(Sub()
+                         Do Until fatto
+                             s.Send(Text.Encoding.ASCII.GetBytes("x"))
+                         Loop
+                     End Sub)
+            For i = 1 To 200
+                Assert.Equal("", Ask(cln2, "Q@").Replace("x", ""))
+            Next
+            fatto = True
+        End Using
     End Sub
 
     <Fact>
