@@ -131,7 +131,7 @@ Public Class TCPserver
     End Sub
 
     Public Function isConnect() As Boolean
-        Return _srv.Connected
+        Return IsNothing(_srv) = False AndAlso _srv.Connected
     End Function
 
     Public Property EndChar() As Char

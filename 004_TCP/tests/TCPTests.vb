@@ -100,6 +100,7 @@ Public Class TCPTests
     Public Sub ServerAcceptsNextClientAfterOneCloses()
         Dim port = FreePort(), q As New BlockingCollection(Of String)
         Dim srv = Server(port, q)
+        Assert.False(srv.isConnect())
         Using s = Collega(port)
             s.Send(Text.Encoding.ASCII.GetBytes("A@"))
             Assert.Equal("A@", Preso(q))
