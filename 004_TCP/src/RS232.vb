@@ -107,7 +107,7 @@ Public Class TCPserver
     Public Sub Disconnect()
         _TCPlistener.Stop()
         _TCPlistener = Nothing
-        _srv.Disconnect(False)
+        _srv.Shutdown(SocketShutdown.Both)
         DisableReceiveCommand()
     End Sub
 
@@ -177,14 +177,14 @@ Public Class TCPserver
                             If b(0) = "0" Then
                                 _repThreadReceive = False
                                 _srv.Close()
-                                ' The socket is closed and a new listener thread waits for the
-                                ' next client.
-                                ListenAndAccept()
+                                ' The socket is closed and, unless Disconnect stopped the
+                                ' listener, a new listener thread waits for the next client.
+                                If IsNothing(_TCPlistener) = False Then ListenAndAccept()
                             End If
                         Catch ex As Exception
                             _repThreadReceive = False
                             _srv.Close()
-                            ListenAndAccept()
+                            If IsNothing(_TCPlistener) = False Then ListenAndAccept()
                         End Try
 
                         Cmd = Cmd & AsciiEncoding.GetString(b, 0, 1)

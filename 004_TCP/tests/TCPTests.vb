@@ -110,7 +110,11 @@ Public Class TCPTests
             Assert.Equal("B@", Preso(q))
             Dim b(9) As Byte
             Assert.Equal("OK:B@", Text.Encoding.ASCII.GetString(b, 0, s.Receive(b)))
+            ' but none after Disconnect, which ends the receive thread waiting on this one
+            Assert.True(Task.Run(AddressOf srv.Disconnect).Wait(5000), "Disconnect hangs")
         End Using
+        Thread.Sleep(500)
+        Assert.Throws(Of SocketException)(Sub() Call New Sockets.TcpClient().Connect(IPAddress.Loopback, port))
     End Sub
 
 End Class
