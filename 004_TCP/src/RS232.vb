@@ -18,6 +18,7 @@ Public Class TCPclient
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            Throw
         End Try
     End Sub
 
@@ -92,6 +93,7 @@ Public Class TCPserver
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            Throw
         End Try
     End Sub
 
