@@ -1,4 +1,5 @@
 using System;
+using System.Collections;
 using System.IO;
 using System.Net;
 using System.Text;
@@ -14,6 +15,11 @@ namespace CalriNo.CommonLib.Tests
 		static string Msg(string id, string extra = "")
 		{
 			return "<Data type=\"ServiceData\"><Msg id=\"" + id + "\" " + extra + "/></Data>";
+		}
+
+		static AtCommand Cmd(LECOpcodes eOpcode, params string[] astrParams)
+		{
+			return new AtCommand(eOpcode, astrParams);
 		}
 
 		const string Laser = "<Data type=\"LaserConfigData\" rev=\"1.0\"><LsrName>YAG 20</LsrName>" +
@@ -48,6 +54,49 @@ namespace CalriNo.CommonLib.Tests
 			Assert.Equal(PriorityIDs.Suspend, (PriorityIDs)BitConverter.ToInt32(oSuspend.ToBytes(), 0));
 			Assert.Equal(PriorityIDs.Resume, (PriorityIDs)BitConverter.ToInt32(oResume.ToBytes(), 0));
 			Assert.Equal(PriorityIDs.Abort, (PriorityIDs)BitConverter.ToInt32(new AtAbort().ToBytes(), 0));
+		}
+
+		[Fact]
+		public void ObjectCommandsGetDelaysAndLengths()
+		{
+			foreach (bool bEx in new[] { false, true })
+			{
+				int iDelay = bEx ? 0 : 5;
+				// Headings 350 then 10 degrees: the 20 degree turn gets (1 - cos 20) of the poly delay.
+				AtObject oPoly = new AtObject();
+				oPoly.Add(Cmd(LECOpcodes.SetPolyDelay, "100"));
+				oPoly.Add(Cmd(LECOpcodes.SetVariPolyDelayFlag, "1"));
+				oPoly.Add(Cmd(bEx ? LECOpcodes.JumpAbsEx : LECOpcodes.JumpAbs, "0", "0"));
+				oPoly.Add(Cmd(bEx ? LECOpcodes.MarkAbsEx : LECOpcodes.MarkAbs, "1000", "-176"));
+				oPoly.Add(Cmd(bEx ? LECOpcodes.MarkAbsEx : LECOpcodes.MarkAbs, "2000", "0"));
+				Assert.Equal((short)6, ((AtCommand)oPoly.ToCommands()[1]).Parameters[iDelay]);
+
+				// Jumps under the limit (200) scale from the vari delay (100) to the jump delay (200);
+				// longer ones, 63950 too, take the jump delay.
+				AtObject oJumps = new AtObject();
+				oJumps.Add(Cmd(LECOpcodes.SetJumpDelay, "200"));
+				oJumps.Add(Cmd(LECOpcodes.SetVariJumpDelay, "100", "200"));
+				foreach (string strX in new[] { "-32000", "-31950", "32000" })
+					oJumps.Add(Cmd(bEx ? LECOpcodes.JumpAbsEx : LECOpcodes.JumpAbs, strX, "0"));
+				ArrayList lstJumps = oJumps.ToCommands();
+				Assert.Equal((short)125, ((AtCommand)lstJumps[1]).Parameters[iDelay]);
+				Assert.Equal((short)200, ((AtCommand)lstJumps[2]).Parameters[iDelay]);
+			}
+
+			// Commands added after processing, or after Clear, are processed in their turn; the
+			// processed ones stay as they are.
+			AtObject oObject = new AtObject();
+			oObject.Add(Cmd(LECOpcodes.JumpAbs, "0", "0"));
+			oObject.ToBytes();
+			oObject.Add(Cmd(LECOpcodes.SetMarkDelay, "30"));
+			oObject.Add(Cmd(LECOpcodes.MarkAbs, "10", "0"));
+			ArrayList lstCommands = oObject.ToCommands();
+			Assert.Equal(6, ((AtCommand)lstCommands[0]).Parameters.Count);
+			Assert.Equal((short)30, ((AtCommand)lstCommands[1]).Parameters[5]);
+			oObject.Clear();
+			oObject.Add(Cmd(LECOpcodes.JumpAbs, "5", "5"));
+			Assert.Equal(6, ((AtCommand)oObject.ToCommands()[0]).Parameters.Count);
+			Assert.Equal(0u, oObject.TotalExecutionTime);
 		}
 
 		[Fact]

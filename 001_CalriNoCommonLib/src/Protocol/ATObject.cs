@@ -27,6 +27,11 @@ namespace CalriNo.CommonLib.Protocol
 		/// </summary>
 		private bool m_bProcessCommands;
 
+		/// <summary>
+		/// Number of leading commands already processed; only those after them are processed next
+		/// </summary>
+		private int m_iProcessed;
+
 		private ArrayList m_lstInstructions = new ArrayList();
 
 		private int objIndex = -1;
@@ -71,7 +76,7 @@ namespace CalriNo.CommonLib.Protocol
 			get
 			{
 				// This sums the ExecutionTime of each mark and jump. It is zero until
-				// ProcessCommands has run, and it is never reset by Clear.
+				// ProcessCommands has run, and Clear resets it.
 				return (uint)totalExecutionTime;
 			}
 		}
@@ -139,6 +144,7 @@ namespace CalriNo.CommonLib.Protocol
 		/// <param name="poCommand">AtCommand that is being placed in this object.</param>
 		public int Add( AtCommand poCommand )
 		{
+			m_bProcessCommands = false;
 			return m_lstInstructions.Add( poCommand );
 		}
 
@@ -148,6 +154,8 @@ namespace CalriNo.CommonLib.Protocol
 		public void Clear()
 		{
 			m_lstInstructions.Clear();
+			m_iProcessed = 0;
+			totalExecutionTime = 0;
 			// this resets the object index 
 			// the object index does not represent the number of AtCommands collected
 			// in the object.
@@ -229,8 +237,8 @@ namespace CalriNo.CommonLib.Protocol
 		public ArrayList ToCommands() 
 		{
 			ArrayList oCommands = new ArrayList();
-			// Processing happens at most once per object. Later calls return the already processed
-			// list.
+			// Only the commands added since the last processing are processed; the others are
+			// returned as they are.
 			if (!m_bProcessCommands)
 				ProcessCommands();
 
@@ -386,7 +394,8 @@ namespace CalriNo.CommonLib.Protocol
 		/// <summary>
 		/// Finalizes the AtCommands stored in this object in the ProcessCommands method.
 		/// This is where poly / jump delay, speed params, lengths are determined.
-		/// This method is called only once - after which the m_bProcessCommands is flagged.
+		/// Each command is processed once: m_iProcessed counts those done and m_bProcessCommands
+		/// is flagged until more are added.
 		/// </summary>
 		private void ProcessCommands() 
 		{
@@ -406,10 +415,10 @@ namespace CalriNo.CommonLib.Protocol
 			short sLengthHighWord, sLengthLowWord;
 			double dblAngle, dblAngleDiff;
       
-			int j = 0;
+			int j = m_iProcessed;
 			// j follows each command's position in the original list. The positions of Set
 			// commands are recorded so those commands can be removed after the loop.
-			foreach ( AtCommand oCommand in m_lstInstructions )
+			foreach ( AtCommand oCommand in m_lstInstructions.GetRange( m_iProcessed, m_lstInstructions.Count - m_iProcessed ) )
 			{
 				switch ( oCommand.Opcode )
 				{
@@ -478,10 +487,10 @@ namespace CalriNo.CommonLib.Protocol
 								if ( iMarks > 2 )
 								{
 									// The direction change is folded into the 0 to 180 range. For
-									// example, 350 against 10 gives 340, which is stored as 160.
+									// example, 350 against 10 gives 340, which is stored as 20.
 									dblAngleDiff = ( dblPrevAngle > dblAngle ) ? ( dblPrevAngle - dblAngle ) : ( dblAngle - dblPrevAngle );
 									if ( dblAngleDiff > 180 )
-										dblAngleDiff -= 180;
+										dblAngleDiff = 360 - dblAngleDiff;
            
 									// The corner delay goes on the previous command, because that
 									// command ends at the corner.
@@ -497,15 +506,15 @@ namespace CalriNo.CommonLib.Protocol
 						if (oCommand.Opcode == LECOpcodes.JumpAbsEx)
 						{
 							if ((lLength != 0) && poMarkJumpParams.bVariJumpDelayFlag && 
-								((short)lLength < (short)poMarkJumpParams.sVariJumpDelayLimit))
+								(lLength < poMarkJumpParams.sVariJumpDelayLimit))
 							{
-								// The delay scales linearly with jump length below the limit. The
-								// division runs before the multiply. For example, jump 500, vari
-								// 100, limit 200 and length 50 give 50 * (400 / 200) = 100.
-								sDelay = (short) ( (long) lLength * 
-									(( (long) poMarkJumpParams.sJumpDelay - 
+								// The delay scales linearly with jump length below the limit, from
+								// the vari delay up to the jump delay. For example, jump 500, vari
+								// 100, limit 200 and length 50 give 100 + 50 * 400 / 200 = 200.
+								sDelay = (short) ( poMarkJumpParams.sVariJumpDelay + (long) lLength * 
+									( (long) poMarkJumpParams.sJumpDelay - 
 									(long) poMarkJumpParams.sVariJumpDelay ) / 
-									( (long) poMarkJumpParams.sVariJumpDelayLimit ) ));
+									( (long) poMarkJumpParams.sVariJumpDelayLimit ) );
 							}
 							else
 							{
@@ -596,7 +605,7 @@ namespace CalriNo.CommonLib.Protocol
 								{
 									dblAngleDiff = ( dblPrevAngle > dblAngle ) ? ( dblPrevAngle - dblAngle ) : ( dblAngle - dblPrevAngle );
 									if ( dblAngleDiff > 180 )
-										dblAngleDiff -= 180;
+										dblAngleDiff = 360 - dblAngleDiff;
            
 									// Index 5 holds the delay slot of the previous plain move, as
 									// appended by the Add below.
@@ -612,12 +621,12 @@ namespace CalriNo.CommonLib.Protocol
 						if (oCommand.Opcode == LECOpcodes.JumpAbs)
 						{
 							if ((lLength != 0) && poMarkJumpParams.bVariJumpDelayFlag && 
-								((short)lLength < (short)poMarkJumpParams.sVariJumpDelayLimit))
+								(lLength < poMarkJumpParams.sVariJumpDelayLimit))
 							{
-								sDelay = (short) ( (long) lLength * 
-									(( (long) poMarkJumpParams.sJumpDelay - 
+								sDelay = (short) ( poMarkJumpParams.sVariJumpDelay + (long) lLength * 
+									( (long) poMarkJumpParams.sJumpDelay - 
 									(long) poMarkJumpParams.sVariJumpDelay ) / 
-									( (long) poMarkJumpParams.sVariJumpDelayLimit ) ));
+									( (long) poMarkJumpParams.sVariJumpDelayLimit ) );
 							}
 							else
 							{
@@ -760,8 +769,9 @@ namespace CalriNo.CommonLib.Protocol
 				m_lstInstructions.RemoveAt( (int) oRemovables[ (int) i - 1 ] );
 			}
 
-			// Setting this flag is what stops a second pass from inserting and appending the
-			// parameters again.
+			// Setting this flag and the count is what stops a second pass from inserting and
+			// appending the parameters again.
+			m_iProcessed = m_lstInstructions.Count;
 			m_bProcessCommands = true;
 		}//ProcessCommands
 
@@ -773,6 +783,7 @@ namespace CalriNo.CommonLib.Protocol
 		/// <param name="jobCommands"></param>
 		public void JobCommandsToObject(ArrayList jobCommands)
 		{
+			m_bProcessCommands = false;
 			foreach(AtCommand atCommand in jobCommands)
 			{
 				m_lstInstructions.Add(atCommand);
