@@ -83,6 +83,11 @@ namespace CalriNo.CommonLib.Tests
 				Assert.Equal((short)200, ((AtCommand)lstJumps[2]).Parameters[iDelay]);
 			}
 
+			// Relative extended moves carry three 32-bit words, as the absolute ones.
+			byte[] abRel = Cmd(LECOpcodes.MarkRelEx, "1", "-2", "3").ToBytes();
+			Assert.Equal(20, abRel.Length);
+			Assert.Equal(-2, BitConverter.ToInt32(abRel, 6));
+
 			// Commands added after processing, or after Clear, are processed in their turn; the
 			// processed ones stay as they are.
 			AtObject oObject = new AtObject();

@@ -51,7 +51,7 @@ PRIORITY = {1111: "Abort", 1112: "Alive", 1113: "Adjust", 1114: "Run", 1115: "Up
 OPS = {0x0014: "LaserSignalOn", 0x0015: "LaserSignalOff", 0x0041: "BeginJob", 0x0042: "EndJob",
        0x1043: "JobMarker", 0x3001: ("LaserOn", 8), 0x3002: ("LongDelay", 8), 0xB000: ("JumpAbs", 16),
        0xB001: ("JumpRel", 16), 0xB003: ("MarkAbs", 16), 0xB004: ("MarkRel", 16), 0xD133: ("JumpAbsEx", 20),
-       0xD132: ("MarkAbsEx", 20), 0xD139: "JumpRelEx", 0xD138: "MarkRelEx", 0x400B: ("WriteAnalog", 8),
+       0xD132: ("MarkAbsEx", 20), 0xD139: ("JumpRelEx", 20), 0xD138: ("MarkRelEx", 20), 0x400B: ("WriteAnalog", 8),
        0x400C: ("WriteDigital", 8), 0x5040: ("ApplicationEvent", 8), 0x4100: ("SetMarkSpeed", 8),
        0x4101: ("SetJumpSpeed", 8), 0x3123: "SetPMMarkSpeedPct", 0x1102: "SetLaserPower", 0x1103: "SetLaserOffDelay",
        0x3124: "SetPMLaserPowerPct", 0x2104: "SetLaserOnDelay", 0x1106: "WobbleEnable", 0x3131: ("SetOffset", 8),

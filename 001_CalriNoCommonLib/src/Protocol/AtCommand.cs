@@ -1751,6 +1751,8 @@ namespace CalriNo.CommonLib.Protocol
 				case LECOpcodes.SetTransform:
 				case LECOpcodes.JumpAbsEx:
 				case LECOpcodes.MarkAbsEx:
+				case LECOpcodes.JumpRelEx:
+				case LECOpcodes.MarkRelEx:
 				case LECOpcodes.LaserRegulation:
 					return 20;
 
