@@ -54,6 +54,11 @@ namespace CalriNo.CommonLib.Tests
 			Assert.Equal(PriorityIDs.Suspend, (PriorityIDs)BitConverter.ToInt32(oSuspend.ToBytes(), 0));
 			Assert.Equal(PriorityIDs.Resume, (PriorityIDs)BitConverter.ToInt32(oResume.ToBytes(), 0));
 			Assert.Equal(PriorityIDs.Abort, (PriorityIDs)BitConverter.ToInt32(new AtAbort().ToBytes(), 0));
+
+			// StopCurrentSequence is accepted only when its Msg is there; no content gives no bytes.
+			Assert.True(new AtStopCurSeq().FromXML(Msg("StopCurrentSequence")));
+			Assert.False(new AtStopCurSeq().FromXML("<Data type=\"ServiceData\"/>"));
+			Assert.Null(new ActionData().ToBytes());
 		}
 
 		[Fact]

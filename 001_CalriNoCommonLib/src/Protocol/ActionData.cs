@@ -30,8 +30,8 @@ namespace CalriNo.CommonLib.Protocol
 		/// </summary>
 		public byte[] ToBytes()
 		{
-			// ActionContent is expected to be non-null; a null value throws here.
-			if(ActionContent.Length==0)
+			// No content assigned (null) is no content too.
+			if(ActionContent == null || ActionContent.Length==0)
 				return null;
 			// The result is a separate copy, so changes to it do not affect ActionContent.
 			byte[] buffer = new byte[ActionContent.Length];

@@ -99,7 +99,7 @@ namespace CalriNo.CommonLib.Protocol
 			xmlRead.Close( );
 			oData.Close( );
 
-			return true;
+			return bOK;
 		}
 	}
 
