@@ -237,6 +237,13 @@ namespace CalriNo.CommonLib.Tests
 		}
 
 		[Fact]
+		public void StoragePathsWithoutInstallFolder()
+		{
+			// This machine has no install folder in the registry: the paths start at \LEC.
+			Assert.Equal(Path.Combine(@"\LEC", "Config"), CommonSvrUtil.FullConfigPath);
+		}
+
+		[Fact]
 		public void CurrentAddressIsAmongHostAddresses()
 		{
 			IPAddress oAddress = IPAddressEx.CurrentAddress;

@@ -26,8 +26,7 @@ namespace CalriNo.CommonLib.General
             {
                 // Example: with PermFlashStoragePath "Flash" the result is "\Flash\LEC".
                 string strPath = @"\LEC";
-                // PermFlashStoragePath can be null when the registry value is missing, and then
-                // this Length access throws.
+                // PermFlashStoragePath is empty when the registry value is missing.
                 if (PermFlashStoragePath.Length > 0)
                     strPath = @"\" + PermFlashStoragePath + strPath;
 
@@ -104,10 +103,11 @@ namespace CalriNo.CommonLib.General
                         object obj = objKey.GetValue("InstallFolder");
                         if (obj != null)
                             m_strFlashPath = obj.ToString();
+                        objKey.Close();
                     }
                 }
                
-                return m_strFlashPath;
+                return (m_strFlashPath == null) ? "" : m_strFlashPath;
             }
         }
 
