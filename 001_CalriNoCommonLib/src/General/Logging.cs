@@ -431,7 +431,8 @@ namespace CalriNo.CommonLib.General
 
         public void LogTemp(string opCode, int intValue)
         {
-            stringArray.Add(opCode + ":  " + intValue.ToString());
+            lock (thisLock)
+                stringArray.Add(opCode + ":  " + intValue.ToString());
         }
 
 		public void ForceLog()

@@ -49,7 +49,7 @@ namespace CalriNo.CommonLib.Protocol
                 {
                     if (orReader.Name.CompareTo("Data") == 0)
                     {
-                        if (orReader.GetAttribute("type").CompareTo("ServiceData") == 0)
+                        if ("ServiceData".CompareTo(orReader.GetAttribute("type")) == 0)
                         {
                             bRunning = orReader.Read();
                             continue;
@@ -62,7 +62,12 @@ namespace CalriNo.CommonLib.Protocol
 
                     if (orReader.Name.CompareTo("Msg") == 0)
                     {
-                        if (orReader.GetAttribute("id").CompareTo("Abort") == 0)
+                        if (orReader.GetAttribute("id") == null)
+                        {
+                            // A Msg without an id ends the scan with Unknown.
+                            break;
+                        }
+                        else if (orReader.GetAttribute("id").CompareTo("Abort") == 0)
                         {
                             bAbortCheck = true;
                         }

@@ -48,7 +48,7 @@ namespace CalriNo.CommonLib.Protocol
 			string	strCorBinFilename;
 			// The cached binary sits beside the XML with the same base name and a .cor extension,
 			// for example C:\cfg\lens.xml gives C:\cfg\lens.cor.
-			strCorBinFilename	 = Path.GetDirectoryName(pstrFilename) + "\\" + Path.GetFileNameWithoutExtension(pstrFilename);
+			strCorBinFilename	 = Path.Combine(Path.GetDirectoryName(pstrFilename), Path.GetFileNameWithoutExtension(pstrFilename));
             strCorBinFilename	+= ".cor";
 
 			// An existing .cor file wins over the XML even when the XML is newer or missing, and
