@@ -37,6 +37,7 @@ namespace CalriNo.CommonLib.Tests
 			// Another message, or data that is not ServiceData, is refused.
 			Assert.False(oAbort.FromXML(Msg("Suspend")));
 			Assert.False(oAbort.FromXML("<Data type=\"LaserConfigData\"/>"));
+			Assert.False(oAbort.FromXML("<Data type=\"ServiceData\"/>"));
 		}
 
 		[Fact]
@@ -51,6 +52,7 @@ namespace CalriNo.CommonLib.Tests
 			AtSuspend oSuspend = new AtSuspend();
 			AtResume oResume = new AtResume();
 			Assert.True(oSuspend.FromXML(Msg("Suspend")) && oResume.FromXML(Msg("Resume")));
+			Assert.False(oSuspend.FromXML("<Data type=\"ServiceData\"/>") || oResume.FromXML("<Data type=\"ServiceData\"/>"));
 			Assert.Equal(PriorityIDs.Suspend, (PriorityIDs)BitConverter.ToInt32(oSuspend.ToBytes(), 0));
 			Assert.Equal(PriorityIDs.Resume, (PriorityIDs)BitConverter.ToInt32(oResume.ToBytes(), 0));
 			Assert.Equal(PriorityIDs.Abort, (PriorityIDs)BitConverter.ToInt32(new AtAbort().ToBytes(), 0));

@@ -36,8 +36,8 @@ namespace CalriNo.CommonLib.Protocol
 			return bytes;
         }
         /// <summary>
-        /// Returns false when the Data element is not ServiceData or the first Msg is not Abort;
-        /// returns true otherwise, including when no Msg element is found at all.
+        /// Returns false when the Data element is not ServiceData, the first Msg is not Abort or
+        /// no Msg element is found at all; returns true otherwise.
         /// </summary>
         public bool FromXML(string pstrData)
         {
@@ -101,7 +101,7 @@ namespace CalriNo.CommonLib.Protocol
             orReader.Close();
             swReader.Close();
 
-            return true;
+            return bAbort;
         }
     }
 }

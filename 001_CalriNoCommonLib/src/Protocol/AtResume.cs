@@ -28,8 +28,8 @@ namespace CalriNo.CommonLib.Protocol
         }
 
         /// <summary>
-        /// Returns true unless the Data type or the first Msg id does not match; a missing id
-        /// attribute throws NullReferenceException.
+        /// Returns true unless the Data type or the first Msg id does not match or no Msg is found;
+        /// a missing id attribute throws NullReferenceException.
         /// </summary>
         public bool FromXML(string pstrData)
         {
@@ -81,7 +81,7 @@ namespace CalriNo.CommonLib.Protocol
             orReader.Close();
             swReader.Close();
 
-            return true;
+            return bResumeCheck;
         }
     }
 }

@@ -76,7 +76,7 @@ namespace CalriNo.CommonLib.Protocol
             orReader.Close();
             swReader.Close();
 
-            return true;
+            return bSuspend;
         }
     }
 }
