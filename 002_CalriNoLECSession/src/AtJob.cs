@@ -576,9 +576,9 @@ namespace CalriNo.LECSession
                             // Zeros are appended to the pixel text so that the packing loop reads
                             // real values. Example: 6 pixels have a remainder of 2, so ",0,0" is
                             // appended and the count becomes 8.
-                            for (int z2 = 0; z2 < recordCount % 4; z2++) s += ",0";
+                            for (int z2 = 0; z2 < 4 - recordCount % 4; z2++) s += ",0";
                             XmlHelper.getElementParams(ref strSegments, s, uiMaxInt);
-                            recordCount += recordCount % 4;
+                            recordCount += 4 - recordCount % 4;
                         }
                     }
                     // The spacing between pixel positions along the line, in bits. Example: a
@@ -922,6 +922,7 @@ namespace CalriNo.LECSession
                         bestError = calculatedError;
                         if (bestError < 0)
                         {
+                            bestStepSize = stepSize;
                             goodValues = true;
                             break;
                         }

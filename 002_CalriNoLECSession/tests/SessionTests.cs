@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Concurrent;
 using System.IO;
+using System.Linq;
 using System.Net;
 using System.Net.Sockets;
 using System.Text;
@@ -70,6 +71,14 @@ namespace CalriNo.LECSession.Tests
 			{
 			}
 			Assert.Equal(0x42u, uiEvent);
+			// A speed beyond the fastest step (200 bits in 10 us) gets that step; a raster line of 5
+			// pixels is padded to 8, so its 2 records hold the 4 words sent and MarkAbs follows it.
+			Assert.Equal(Success, oSession.sendStreamData2("<Data type=\"JobData\" rev=\"2.0\"><segment>" +
+				"<SetMarkStepTime>0</SetMarkStepTime><SetMarkSpeed>30000000</SetMarkSpeed><set id=\"PixelMap\">" +
+				string.Join(",", Enumerable.Range(0, 256)) + "</set><SetRasterMode>0</SetRasterMode>" +
+				"<RasterLine X=\"100\" Y=\"0\" Z=\"0\">1,2,3,4,5</RasterLine><MarkAbs>300,400</MarkAbs></segment></Data>",
+				Wait, true, out uiTime));
+			m_oBoard.WaitLog(iFrom, "job: ", "SetMarkSpeed(10,200) RasterLine(", ",2,0,513,1027,5) MarkAbs(300,400");
 			oSession.logoutSession(Wait);
 		}
 
@@ -91,6 +100,7 @@ namespace CalriNo.LECSession.Tests
 			Assert.True(oComplete.WaitOne(5000));
 			Assert.Equal(Success, oSession.sendStreamData(Job));
 			oSession.logoutSession(Wait);
+
 		}
 
 		[Fact]
@@ -170,6 +180,7 @@ namespace CalriNo.LECSession.Tests
 			Session oSession = new Session();
 			Assert.Equal(Session.Error_CommunicationLink, oSession.loginSession("127.0.0.1", "127.0.0.1", Board.FreePorts(4), Wait));
 			Assert.False(oSession.SessionActive);
+
 		}
 
 		[Theory]
