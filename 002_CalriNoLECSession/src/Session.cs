@@ -4019,29 +4019,26 @@ namespace CalriNo.LECSession
         {
             try
             {
-                if (onMessageEvent != null)
+                // Only the lower 16 bits hold the opcode.
+                LECOpcodes opCode = AtCommand.ToServerOpcode((int)puiPayloadHigh & 0x0000FFFF);
+                if (opCode == LECOpcodes.Interlocks)
                 {
-                    // Only the lower 16 bits hold the opcode.
-                    LECOpcodes opCode = AtCommand.ToServerOpcode((int)puiPayloadHigh & 0x0000FFFF);
-                    if (opCode == LECOpcodes.Interlocks)
-                    {
-                        // Check for abort messages.
-                        int iCode = (int)((puiPayloadHigh >> (int)16) & 0x0000FFFF);
+                    // Check for abort messages.
+                    int iCode = (int)((puiPayloadHigh >> (int)16) & 0x0000FFFF);
 
-                        if ((iCode >= (int)DeviceEvents.FirstUserEvent) &&
-                            (iCode <= (int)DeviceEvents.LastUserEvent))
-                        {
-                            // AbortComplete ends the waiting state, and this same event is then
-                            // delivered to subscribers.
-                            if (iCode == (int)DeviceEvents.AbortComplete)
-                                WaitForAbort = false;
-                        }
-                    }
-                    // While an abort is pending, events are dropped rather than queued.
-                    if (!WaitForAbort)
+                    if ((iCode >= (int)DeviceEvents.FirstUserEvent) &&
+                        (iCode <= (int)DeviceEvents.LastUserEvent))
                     {
-                        onMessageEvent(puiPayloadHigh, puiPayloadLow);
+                        // AbortComplete ends the waiting state, and this same event is then
+                        // delivered to subscribers.
+                        if (iCode == (int)DeviceEvents.AbortComplete)
+                            WaitForAbort = false;
                     }
+                }
+                // While an abort is pending, events are dropped rather than queued.
+                if (!WaitForAbort && onMessageEvent != null)
+                {
+                    onMessageEvent(puiPayloadHigh, puiPayloadLow);
                 }
             }
             catch (Exception)

@@ -101,6 +101,20 @@ namespace CalriNo.LECSession.Tests
 			Assert.Equal(Success, oSession.sendStreamData(Job));
 			oSession.logoutSession(Wait);
 
+			// Without a message subscriber the AbortComplete event ends the pending abort too.
+			iFrom = m_oBoard.LineCount;
+			oSession = Login();
+			m_oBoard.WaitLog(iFrom, "[P+2 event] connected");
+			Assert.Equal(Success, oSession.sendPriorityData(oAbort));
+			uint uiStatus = Session.Error_Aborting;
+			for (int i = 0; i < 100 && uiStatus == Session.Error_Aborting; i++)
+			{
+				Thread.Sleep(50);
+				uiStatus = oSession.sendStreamData(Job);
+			}
+			Assert.Equal(Success, uiStatus);
+			oSession.logoutSession(Wait);
+
 		}
 
 		[Fact]
