@@ -4120,7 +4120,8 @@ namespace CalriNo.LECSession
                     Logging.Instance.Log("Invoke(LECSession.sendStreamData()) force SendData() to end.\n");
                     // The worker thread could be hung inside of TcpClient Write.  Simply cancel the timeout
                     //  on that request to allow the worker thread to exit gracefully.  SetSocketOption( ) also doesn't work.
-                    tcpDataStream.WriteTimeout = 10;
+                    if (tcpDataStream != null)
+                        tcpDataStream.WriteTimeout = 10;
 
                     // Wait up to 1 minute for the worker to complete.
                     if (!poSignal.WaitOne(1000 * 60, false))

@@ -115,6 +115,27 @@ namespace CalriNo.LECSession.Tests
 			Assert.Equal(Success, uiStatus);
 			oSession.logoutSession(Wait);
 
+			// An abort acknowledged after its timeout is a timeout, also before any login.
+			int iPort = Board.FreePorts(2);
+			TcpListener oPriority = new TcpListener(IPAddress.Loopback, iPort + 1);
+			oPriority.Start();
+			Thread oLateBoard = new Thread(() =>
+			{
+				using (TcpClient oClient = oPriority.AcceptTcpClient())
+				{
+					oClient.GetStream().Read(new byte[TransmitPacket.FixedPacketSize + 8], 0, TransmitPacket.FixedPacketSize + 8);
+					Thread.Sleep(2000);
+					oClient.GetStream().Write(new byte[4], 0, 4);
+				}
+			});
+			oLateBoard.IsBackground = true;
+			oLateBoard.Start();
+			oSession = new Session();
+			oSession.RemoteIPAddress = "127.0.0.1";
+			oSession.RemoteIPPort = iPort;
+			Assert.Equal(Session.Error_Timeout, oSession.sendPriorityData(oAbort, 1));
+			Assert.True(oLateBoard.Join(10000));
+			oPriority.Stop();
 		}
 
 		[Fact]
