@@ -198,9 +198,13 @@ namespace CalriNo.LECSession
 					return true;
 				}
 
-				// The first read holds the header of at most FixedPacketSize bytes; the payload is
-				// read separately below.
+				// The header of FixedPacketSize bytes is read first, in as many pieces as TCP gives
+				// it; the payload is read separately below.
 				int qty = tcpEventStream.Read(dataBuffer,0,dataBuffer.Length);
+				for( int got = qty; got > 0 && qty < dataBuffer.Length; qty += got )
+					got = tcpEventStream.Read(dataBuffer,qty,dataBuffer.Length-qty);
+				if( qty != dataBuffer.Length )
+					return false;
 
 				//
 				// We need to read the header info first and pull out the size of the

@@ -193,6 +193,41 @@ namespace CalriNo.LECSession.Tests
 		}
 
 		[Fact]
+		public void EventWhoseHeaderComesInTwoPiecesIsRaised()
+		{
+			int iPort = Board.FreePorts(3);
+			TcpListener[] aoBoard = new TcpListener[3];
+			for (int i = 0; i < aoBoard.Length; i++)
+			{
+				aoBoard[i] = new TcpListener(IPAddress.Loopback, iPort + i);
+				aoBoard[i].Start();
+			}
+			Session oSession = new Session();
+			oSession.KeepAliveRetryTime = 0;
+			BlockingCollection<uint> oEvents = new BlockingCollection<uint>();
+			oSession.OnMessageEvent += (high, low) => oEvents.Add(high);
+			Assert.Equal(Success, oSession.loginSession("127.0.0.1", "127.0.0.1", iPort, Wait));
+			using (TcpClient oEventChannel = aoBoard[2].AcceptTcpClient())
+			{
+				TransmitPacket oPacket = new TransmitPacket();
+				oPacket.Opcode = 8;
+				oPacket.Data = new byte[] { 0x42, 0, 0, 0, 0, 0, 0, 0 };
+				oPacket.DataSize = (uint)oPacket.Data.Length;
+				byte[] abytePacket = oPacket.ToBytes();
+				NetworkStream oStream = oEventChannel.GetStream();
+				oStream.Write(abytePacket, 0, 10);
+				Thread.Sleep(200);
+				oStream.Write(abytePacket, 10, abytePacket.Length - 10);
+				uint uiEvent;
+				Assert.True(oEvents.TryTake(out uiEvent, 5000));
+				Assert.Equal(0x42u, uiEvent);
+			}
+			oSession.logoutSession(Wait);
+			foreach (TcpListener oListener in aoBoard)
+				oListener.Stop();
+		}
+
+		[Fact]
 		public void KeepAliveLossRaisesConnectionEventFalse()
 		{
 			using (Board oBoard = Board.Start("--ftp-port", "0", "--alive-replies", "1"))
