@@ -151,7 +151,6 @@ namespace CalriNo.LECSession
 
         private string strUsername = "EC1000_1_4_2";
         private string strPassword = "FTP_PASSWORD_PLACEHOLDER";
-        private String m_strData = "";
 
         // General connection information
         private TcpClient tcpDataChannel = null;
@@ -243,7 +242,7 @@ namespace CalriNo.LECSession
 
 
         // Hashtable to hold onto data for interfaces. 
-        private Hashtable m_lstParameters = new Hashtable();
+        private Hashtable m_lstParameters = Hashtable.Synchronized(new Hashtable());
 
         /// <summary>
         /// Count of stream sends currently waiting in Invoke; read and written only through
@@ -255,9 +254,6 @@ namespace CalriNo.LECSession
 
         // FTP multiple connection object
         private CalriNo.FTP.FtpConnection moveFileConnection = null;
-
-        // Invoke completion status
-        private uint m_uiInvokeStatus = 0;
 
 
         #endregion // Member Variables
@@ -625,7 +621,7 @@ namespace CalriNo.LECSession
                     return (internalLoginSession(localAddress, remoteAddress, remotePortNumber, pstrUsername, pstrPassword, puiTimeout));
 
                 // Holds the status the worker stored just before signalling the event.
-                return (m_uiInvokeStatus);
+                return ((uint)arlArgs[arlArgs.Count - 1]);
             }
             catch (Exception poException)
             {
@@ -654,7 +650,7 @@ namespace CalriNo.LECSession
 
             // Status must be stored before Set, because the waiting caller reads it as soon as the
             // event fires.
-            m_uiInvokeStatus = uiStatus;
+            arlArgs.Add(uiStatus);
             oMREvent.Set();
         }
 
@@ -1132,7 +1128,7 @@ namespace CalriNo.LECSession
                 else if (uiStatus == InvokeState.InvokeFailed)
                     return (internalLogoutSession(puiTimeout));
 
-                return (m_uiInvokeStatus);
+                return ((uint)arlArgs[arlArgs.Count - 1]);
             }
             catch (Exception poException)
             {
@@ -1151,7 +1147,7 @@ namespace CalriNo.LECSession
 
             uint uiStatus = internalLogoutSession(puiTimeout);
 
-            m_uiInvokeStatus = uiStatus;
+            arlArgs.Add(uiStatus);
             oMREvent.Set();
         }
 
@@ -1222,7 +1218,7 @@ namespace CalriNo.LECSession
             else if (uiStatus == InvokeState.InvokeFailed)
                 return (internalCopyJobData(iTargetLocation, pstrStorageName, puiTimeout));
 
-            return (m_uiInvokeStatus);
+            return ((uint)arlArgs[arlArgs.Count - 1]);
         }
 
         private void InvokeCopyJobData()
@@ -1236,7 +1232,7 @@ namespace CalriNo.LECSession
 
             uint uiStatus = internalCopyJobData(iTargetLocation, pstrStorageName, puiTimeout);
 
-            m_uiInvokeStatus = uiStatus;
+            arlArgs.Add(uiStatus);
             oMREvent.Set();
         }
 
@@ -1393,7 +1389,7 @@ namespace CalriNo.LECSession
             else if (uiStatus == InvokeState.InvokeFailed)
                 return (internalSendFixedData(poData, pstrData, pstrStorageName, pbApplyTransforms, puiTimeout));
 
-            return (m_uiInvokeStatus);
+            return ((uint)arlArgs[arlArgs.Count - 1]);
         }
 
         private void InvokeSendFixedData()
@@ -1409,7 +1405,7 @@ namespace CalriNo.LECSession
 
             uint uiStatus = internalSendFixedData(poData, pstrData, pstrStorageName, pbApplyTransforms, puiTimeout);
 
-            m_uiInvokeStatus = uiStatus;
+            arlArgs.Add(uiStatus);
             oMREvent.Set();
         }
 
@@ -1613,7 +1609,7 @@ namespace CalriNo.LECSession
                 else if (uiStatus == InvokeState.InvokeFailed)
                     return (internalSaveJobData(targetLocation, pstrStorageName, pstrJobData, puiAccessType, puiTimeout));
 
-                return (m_uiInvokeStatus);
+                return ((uint)arlArgs[arlArgs.Count - 1]);
             }
             catch (Exception poException)
             {
@@ -1636,7 +1632,7 @@ namespace CalriNo.LECSession
 
             uint uiStatus = internalSaveJobData(targetLocation, pstrStorageName, pstrJobData, puiAccessType, puiTimeout);
 
-            m_uiInvokeStatus = uiStatus;
+            arlArgs.Add(uiStatus);
             oMREvent.Set();
         }
 
@@ -1815,7 +1811,7 @@ namespace CalriNo.LECSession
             else if (uiStatus == InvokeState.InvokeFailed)
                 return (internalSendBinaryData(piDataType, fileDestination, pstrData, pstrStorageName, pbOverwrite, puiTimeout, bJobExtension));
 
-            return (m_uiInvokeStatus);
+            return ((uint)arlArgs[arlArgs.Count - 1]);
         }
 
 
@@ -1834,7 +1830,7 @@ namespace CalriNo.LECSession
 
             uint uiStatus = internalSendBinaryData(piDataType, fileDestination, pstrData, pstrStorageName, pbOverwrite, puiTimeout, bJobExtension);
 
-            m_uiInvokeStatus = uiStatus;
+            arlArgs.Add(uiStatus);
             oMREvent.Set();
         }
 
@@ -2364,8 +2360,8 @@ namespace CalriNo.LECSession
 		}
 		
         /// <summary>
-        /// Wraps the fetch in the worker pattern; the worker writes the text into m_strData, which
-        /// is copied out after the wait.
+        /// Wraps the fetch in the worker pattern; the worker adds the text to the argument list,
+        /// from which it is copied out after the wait.
         /// </summary>
         public uint requestFixedData(int piDataType, string pstrStorageName, out string pstrData, uint puiTimeout)
         {
@@ -2389,8 +2385,8 @@ namespace CalriNo.LECSession
                 else if (uiStatus == InvokeState.InvokeFailed)
                     return (internalRequestFixedData(piDataType, pstrStorageName, out pstrData, puiTimeout));
 
-                pstrData = m_strData;
-                return (m_uiInvokeStatus);
+                pstrData = (string)arlArgs[arlArgs.Count - 2];
+                return ((uint)arlArgs[arlArgs.Count - 1]);
             }
             catch (Exception poException)
             {
@@ -2409,11 +2405,13 @@ namespace CalriNo.LECSession
             string pstrStorageName = (string)arlArgs[2];
             uint puiTimeout = (uint)arlArgs[3];
 
-            // The worker's output goes into the shared field so the caller can pick it up after
+            // The worker's output goes into the argument list so the caller can pick it up after
             // the event is set.
-            uint uiStatus = internalRequestFixedData(piDataType, pstrStorageName, out m_strData, puiTimeout);
+            string strData;
+            uint uiStatus = internalRequestFixedData(piDataType, pstrStorageName, out strData, puiTimeout);
 
-            m_uiInvokeStatus = uiStatus;
+            arlArgs.Add(strData);
+            arlArgs.Add(uiStatus);
             oMREvent.Set();
         }
         
@@ -2508,9 +2506,7 @@ namespace CalriNo.LECSession
                         // An empty downloaded file is treated as a local access failure.
                         if (r.BaseStream.Length != 0)
                         {
-                            // Written to the shared field rather than to pstrData, so the out
-                            // parameter of this method stays empty; callers read m_strData.
-                            m_strData = r.ReadToEnd();
+                            pstrData = r.ReadToEnd();
                             r.Close();
                             System.IO.File.Delete(strLocalFile);
                         }
@@ -2532,7 +2528,7 @@ namespace CalriNo.LECSession
                     {
                         // Parsing checks only that the data is valid for the requested type; the
                         // caller still receives the raw text.
-                        poData.FromXML(m_strData);
+                        poData.FromXML(pstrData);
                     }
                     catch (Exception poException)
                     {
@@ -2543,7 +2539,7 @@ namespace CalriNo.LECSession
                 else
                 {
                     // write to string
-                    m_strData = poData.ToXML();
+                    pstrData = poData.ToXML();
                     return Error_NoData;
                 }
                 return Success;
@@ -2924,7 +2920,7 @@ namespace CalriNo.LECSession
             else if (uiStatus == InvokeState.InvokeFailed)
                 return (internalSendStreamData(puiOpcode, pbyteData, puiTimeout));
 
-            return (m_uiInvokeStatus);
+            return ((uint)arlArgs[arlArgs.Count - 1]);
         }
 
         private int SendStreamRefCount
@@ -2960,7 +2956,7 @@ namespace CalriNo.LECSession
 
             uint uiStatus = internalSendStreamData(puiOpcode, pbyteData, puiTimeout);
 
-            m_uiInvokeStatus = uiStatus;
+            arlArgs.Add(uiStatus);
             oMREvent.Set();
         }
 
@@ -3426,7 +3422,7 @@ namespace CalriNo.LECSession
             else if (uiStatus == InvokeState.InvokeFailed)
                 return (internalSendPriorityData(pbyteData, pbWaitForAbort, puiTimeout));
 
-            return (m_uiInvokeStatus);
+            return ((uint)arlArgs[arlArgs.Count - 1]);
         }
 
         private void InvokeSendPriorityData()
@@ -3440,7 +3436,7 @@ namespace CalriNo.LECSession
 
             uint uiStatus = internalSendPriorityData(pbyteData, pbWaitForAbort, puiTimeout);
 
-            m_uiInvokeStatus = uiStatus;
+            arlArgs.Add(uiStatus);
             oMREvent.Set();
         }
 
@@ -4087,7 +4083,6 @@ namespace CalriNo.LECSession
         {
             InvokeState status = InvokeState.Completed;
 
-            m_uiInvokeStatus = Success;
             Thread poWorker = new Thread(poStartObject);
             poWorker.IsBackground = true;
 

@@ -228,6 +228,28 @@ namespace CalriNo.LECSession.Tests
 		}
 
 		[Fact]
+		public void ConcurrentCallsGetTheirOwnResults()
+		{
+			Session oSession = Login();
+			bool bDone = false;
+			uint uiOther = Success;
+			Thread oSender = new Thread(() =>
+			{
+				while (!bDone && uiOther == Success)
+					uiOther = oSession.sendStreamData(Job);
+			});
+			oSender.IsBackground = true;
+			oSender.Start();
+			string strData;
+			for (int i = 0; i < 40; i++)
+				Assert.Equal(Session.Error_DataNotFound, oSession.requestFixedData((int)AtConfigID.LaserConfigID, "Missing", out strData, Wait));
+			bDone = true;
+			Assert.True(oSender.Join(10000));
+			Assert.Equal(Success, uiOther);
+			oSession.logoutSession(Wait);
+		}
+
+		[Fact]
 		public void KeepAliveLossRaisesConnectionEventFalse()
 		{
 			using (Board oBoard = Board.Start("--ftp-port", "0", "--alive-replies", "1"))
