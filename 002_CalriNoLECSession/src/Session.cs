@@ -3555,7 +3555,7 @@ namespace CalriNo.LECSession
                         byte[] abyteOutBuffer = poPacket.ToBytes();
 
                         // Clear the stream write timeout, a previous forced end of a send may have shortened it.
-                        tcpDataStream.WriteTimeout = Timeout.Infinite;
+                        poNet.WriteTimeout = Timeout.Infinite;
 
                         // Ready to send.
                         poNet.Write(abyteOutBuffer, 0, abyteOutBuffer.Length);

@@ -273,6 +273,21 @@ namespace CalriNo.LECSession.Tests
 			Assert.Equal(Session.Error_CommunicationLink, oSession.loginSession("127.0.0.1", "127.0.0.1", Board.FreePorts(4), Wait));
 			Assert.False(oSession.SessionActive);
 
+			// Where only the priority channel listens, the failed login ends with Terminate on it.
+			int iPort = Board.FreePorts(2);
+			TcpListener oPriority = new TcpListener(IPAddress.Loopback, iPort + 1);
+			oPriority.Start();
+			Assert.Equal(Session.Error_CommunicationLink, oSession.loginSession("127.0.0.1", "127.0.0.1", iPort, Wait));
+			using (TcpClient oClient = oPriority.AcceptTcpClient())
+			{
+				NetworkStream oStream = oClient.GetStream();
+				oStream.ReadTimeout = 5000;
+				byte[] abyteTerminate = new byte[TransmitPacket.FixedPacketSize + 8];
+				for (int iRead = 0, iGot = 1; iGot > 0 && iRead < abyteTerminate.Length; iRead += iGot)
+					iGot = oStream.Read(abyteTerminate, iRead, abyteTerminate.Length - iRead);
+				Assert.Equal("57-04-00-00-01-00-00-00", BitConverter.ToString(abyteTerminate, TransmitPacket.FixedPacketSize));
+			}
+			oPriority.Stop();
 		}
 
 		[Theory]
