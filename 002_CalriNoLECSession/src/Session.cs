@@ -1492,9 +1492,9 @@ namespace CalriNo.LECSession
                 {
                     AtUpdate poUpdate = new AtUpdate();
                     poUpdate.Add(strFile);
-                    // The Update message is sent only after a successful upload; its own status is
-                    // not returned, so the caller sees only the upload result.
-                    sendPriorityData(poUpdate.ToBytes(), puiTimeout);
+                    // The Update message is sent only after a successful upload, and its status is
+                    // returned.
+                    uiReturn = sendPriorityData(poUpdate.ToBytes(), puiTimeout);
                 }
                 return (uiReturn);
             }
@@ -2783,8 +2783,6 @@ namespace CalriNo.LECSession
                                 }
                                 else if (strType.CompareTo("ScriptJobData") == 0)
                                 {
-                                    // The status of the script send is not passed back; this path
-                                    // always returns Success.
                                     return (SendScriptJobData(pstrData, puiTimeout));
                                 }
 
@@ -2814,9 +2812,7 @@ namespace CalriNo.LECSession
 
             byte[] scriptData = ParseScriptJobDataXml(pstrData, jobStreamingData);
 
-            sendStreamData(ScriptJobDataOpCode, scriptData, puiTimeout);
-
-            return Success;
+            return (sendStreamData(ScriptJobDataOpCode, scriptData, puiTimeout));
         }
 
         /// <summary>

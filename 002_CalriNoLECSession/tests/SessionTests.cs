@@ -322,6 +322,8 @@ namespace CalriNo.LECSession.Tests
 				Thread.Sleep(100);
 			}
 			Assert.Equal(Session.Buffer_Full, oSession.sendStreamData(uiAckOpcode, abyteJob, 30));
+			Assert.Equal(Session.Buffer_Full, oSession.sendStreamData("<Data type=\"ScriptJobData\" rev=\"1.0\">" +
+				"<ScriptData>AAAA</ScriptData></Data>", 30));
 			// Closing the board resets the connections, which ends the waiting sends.
 			foreach (TcpListener oSilent in aoSilent)
 				oSilent.Stop();
