@@ -259,8 +259,8 @@ namespace CalriNo.LECSession
 					return false;
 
 				// A reply is never waited on: only bytes already queued refresh the timestamp, and
-				// at most 4 are consumed each pass.
-				if( tcpAliveStream.DataAvailable )
+				// all of them are consumed, 4 at a time.
+				while( tcpAliveStream.DataAvailable )
 				{
 					LastTimeTick = DateTime.Now.Ticks/10000000;
 					// We received something from the LEC.

@@ -292,7 +292,7 @@ namespace CalriNo.LECSession
 							// PayloadLow is the string length
 							if( ed.PayloadLow > (long)data.Length - i - EventData.ToBytesSize )
 								return false;
-							byte[] chArray = new byte[ ed.PayloadLow*2];
+							byte[] chArray = new byte[ ed.PayloadLow];
 							Array.Copy(data, i + EventData.ToBytesSize, chArray, 0, (int)ed.PayloadLow);
 							
 							// skip to next data chunk

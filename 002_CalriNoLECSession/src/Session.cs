@@ -2065,7 +2065,10 @@ namespace CalriNo.LECSession
                     usbJobFileItemList.Clear();
                 }
                 else
+                {
+                    client.Disconnect();
                     return Error_PathNotFound;
+                }
 
                 // Set the destination path.  FTP servers will assume this
                 //  directory exists, so manually verify with workdir property.
