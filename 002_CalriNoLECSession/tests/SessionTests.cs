@@ -264,6 +264,18 @@ namespace CalriNo.LECSession.Tests
 				oBoard.WaitLog("[P+3 alive]", "(not answered)");
 				Assert.False(oSession.SessionActive);
 			}
+			// Ten replies' worth of bytes queued at once are all read in one pass, so they do not keep a
+			// link that answers no more alive for ten more seconds.
+			using (Board oBoard = Board.Start("--ftp-port", "0", "--alive-replies", "1", "--alive-bytes", "40"))
+			{
+				Session oSession = new Session();
+				oSession.KeepAliveRetryTime = 2;
+				oSession.HeartbeatPeriod = 1;
+				ManualResetEvent oLost = new ManualResetEvent(false);
+				oSession.OnConnectionEvent += (name, connected) => { if (!connected) oLost.Set(); };
+				Assert.Equal(Success, oSession.loginSession("127.0.0.1", "127.0.0.1", oBoard.Port, Wait));
+				Assert.True(oLost.WaitOne(7000));
+			}
 		}
 
 		[Fact]

@@ -27,7 +27,8 @@ stream job; after an Abort (not Terminate) AbortComplete, an Interlocks event: h
 
 Run: /usr/bin/python3 stubs/EC1000/ec1000.py [--port 14443] [--ftp-port 21] [--ftp-root DIR] [--log FILE]
      (env EC1000_PORT / EC1000_FTP_PORT too; --ftp-port 0 runs without FTP;
-      --alive-replies N answers only the first N keep-alive packets, to try a lost link)
+      --alive-replies N answers only the first N keep-alive packets, to try a lost link;
+      --alive-bytes N answers each with N bytes, 4 by default)
 """
 import argparse, logging, os, shutil, signal, socket, socketserver, struct, sys, tempfile, threading, time
 
@@ -294,7 +295,7 @@ class Stream(Channel):
         else:
             BOARD.run_job(data)
         if opcode & WAIT_FOR_ACK:
-            self.request.sendall(struct.pack("<I", 0))
+            self.request.sendall(bytes(BOARD.alive_bytes))
 
 
 class Priority(Channel):
@@ -329,7 +330,7 @@ class Alive(Channel):
         log(self.name, "opcode=0x%08X size=%d %s%s" % (opcode, len(data), " ".join(map(str, words)),
                                                       "" if answer else " (not answered)"))
         if answer:
-            self.request.sendall(struct.pack("<I", 0))
+            self.request.sendall(bytes(BOARD.alive_bytes))
 
 
 class Server(socketserver.ThreadingTCPServer):
@@ -377,10 +378,12 @@ def main():
     ap.add_argument("--ftp-root", help="folder served by FTP (default: a new temporary folder)")
     ap.add_argument("--log", help="also append the log to this file")
     ap.add_argument("--alive-replies", type=int, default=-1)
+    ap.add_argument("--alive-bytes", type=int, default=4)
     args = ap.parse_args()
     if args.log:
         log_file = open(args.log, "a")
     BOARD = Board(args.alive_replies)
+    BOARD.alive_bytes = args.alive_bytes
     servers = []
     for offset, handler in enumerate((Stream, Priority, Events, Alive)):
         servers.append(Server((HOST, args.port + offset), handler))
