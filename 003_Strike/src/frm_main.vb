@@ -73,5 +73,5 @@ Partial Public Class frm_main
     ''' events. Per Win32, the high bit of the result means the key is down now. The low bit only
     ''' says it was pressed since an earlier call, so do not rely on it.
     ''' </summary>
-    Public Declare Function GetAsyncKeyState Lib "user32" (ByVal vKey As Long) As Integer
+    Public Declare Function GetAsyncKeyState Lib "user32" (ByVal vKey As Integer) As Integer
 End Class

@@ -23,7 +23,7 @@ static int down(KeySym sym)
 	return (keys[code / 8] >> (code % 8)) & 1;
 }
 
-int GetAsyncKeyState(long long vKey)
+int GetAsyncKeyState(int vKey)
 {
 	KeySym sym, sym2 = NoSymbol;
 
