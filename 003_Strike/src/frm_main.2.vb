@@ -20,6 +20,11 @@ Partial Public Class frm_main
 
         While (True)
 
+            ' Keys pressed while another application has focus are left to it.
+            If Form.ActiveForm Is Nothing Then
+                Thread.Sleep(50)
+                Continue While
+            End If
 
             ' A nonzero GetAsyncKeyState result means the key is down, or was pressed since the
             ' last query.
