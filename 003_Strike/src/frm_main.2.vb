@@ -30,7 +30,12 @@ Partial Public Class frm_main
             ' last query.
             If (GetAsyncKeyState(Keys.F9) <> 0) Then
 
-                Laser.EseguiOggetto(Laser.ObjectSelected)
+                Try
+                    ' As with the buttons, a failed run is shown to the operator, and the keys keep working.
+                    Laser.EseguiOggetto(Laser.ObjectSelected)
+                Catch ex As Exception
+                    Me.Invoke(New MethodInvoker(Sub() KryptonMessageBox.Show(ex.Message, "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)))
+                End Try
                 ' Waits for release, or the loop would call EseguiOggetto again every 50 ms while
                 ' F9 is held.
                 While (GetAsyncKeyState(Keys.F9) <> 0)
@@ -42,7 +47,11 @@ Partial Public Class frm_main
 
             If (GetAsyncKeyState(Keys.F10) <> 0) Then
 
-                Laser.EseguiLayer(Laser.LayerSelected)
+                Try
+                    Laser.EseguiLayer(Laser.LayerSelected)
+                Catch ex As Exception
+                    Me.Invoke(New MethodInvoker(Sub() KryptonMessageBox.Show(ex.Message, "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)))
+                End Try
                 While (GetAsyncKeyState(Keys.F10) <> 0)
                     Thread.Sleep(50)
                 End While
@@ -51,7 +60,11 @@ Partial Public Class frm_main
 
             If (GetAsyncKeyState(Keys.F11) <> 0) Then
 
-                Laser.Ingombro()
+                Try
+                    Laser.Ingombro()
+                Catch ex As Exception
+                    Me.Invoke(New MethodInvoker(Sub() KryptonMessageBox.Show(ex.Message, "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)))
+                End Try
                 While (GetAsyncKeyState(Keys.F11) <> 0)
                     Thread.Sleep(50)
                 End While
