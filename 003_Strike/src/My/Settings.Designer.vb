@@ -43,6 +43,14 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property PasswordConfigurazione() As String
+            Get
+                Return CType(Me("PasswordConfigurazione"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
