@@ -192,10 +192,12 @@ Partial Public Class frm_main
                         Laser.JobToXML(SaveJob.FileName)
                     Catch ex As Exception
                         MsgBox(ex.Message, vbCritical, "Errore")
+                        ' The job was not saved, so the form stays open.
+                        e.Cancel = True
                     End Try
                 Case Windows.Forms.DialogResult.No
                 Case Windows.Forms.DialogResult.Cancel
-                    ' Cancel is the only answer that keeps the form open.
+                    ' Cancel keeps the form open, as a failed save does.
                     e.Cancel = True
             End Select
         End If
