@@ -4,6 +4,12 @@ Partial Public Class frm_Conf
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
 
     Private Sub SalvaConfig()
+        ' The port is read first: empty or non-numeric text changes nothing.
+        Dim porta As UInteger
+        If Not UInteger.TryParse(txt_BoardPort.Text, porta) Then
+            KryptonMessageBox.Show("Porta di comunicazione non valida", "Salvataggio", MessageBoxButtons.OK)
+            Exit Sub
+        End If
         ' IO refresh is stopped before any setting changes, and this method does not start it
         ' again.
         _laser.StopRefreshIO()
@@ -11,9 +17,7 @@ Partial Public Class frm_Conf
         With _laser
             .LocalIP = txt_LocalIP.Text
             .BoardIP = txt_BoardIP.Text
-            ' CUInt throws on empty or non-numeric text. At that point LocalIP and BoardIP are
-            ' already changed and nothing has been saved.
-            .BoardPort = CUInt(txt_BoardPort.Text)
+            .BoardPort = porta
             .UserName = txt_UserName.Text
             .PassWord = txt_Password.Text
             .DefaultLaserTick = CInt(num_TimingResolution.Value)
@@ -84,9 +88,9 @@ Partial Public Class frm_Conf
             .InterlockConfig = byteVal
             Dim segnC As DS4components.SegnaliInput
             ' Each of the ten map rows is matched by name against SegnaliInput values -1 to 7.
-            ' When no name matches, segnC keeps the previous row's value, or the enum's zero value
-            ' for the first row. The grid must hold at least ten rows.
+            ' When no name matches, the row gets Nessuno. The grid must hold at least ten rows.
             For Ch As Integer = 0 To 9
+                segnC = DS4components.SegnaliInput.Nessuno
                 For segn As Integer = -1 To 7
                     ' Enum ToString gives the member name, or the number as text when the value
                     ' has no named member.

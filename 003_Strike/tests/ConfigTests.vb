@@ -81,6 +81,11 @@ Public Class ConfigTests
         Dim g = Finestra()
         Assert.Equal({250D, "15001", True, "EseguiJob", "StartMark"}, {Controllo(g, "num_jumpDelay").Value, Controllo(g, "txt_BoardPort").Text,
                      Controllo(g, "chk_AbilitaInterlock").Checked, Controllo(g, "list_MapInput").Rows(3).Cells(1).Value, Controllo(g, "list_MapInput").Rows(9).Cells(1).Value})
+        ' Issue 18: an empty port is refused before any setting changes.
+        Controllo(g, "txt_BoardIP").Text = "10.0.0.9"
+        Controllo(g, "txt_BoardPort").Text = ""
+        ChiudendoIDialoghi(Sub() GetType(frm_Conf).GetMethod("SalvaConfig", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, Nothing))
+        Assert.Equal("127.0.0.1", GetType(frm_Conf).GetField("_laser", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(g).BoardIP)
     End Sub
 
     <Fact>

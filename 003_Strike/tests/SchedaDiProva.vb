@@ -46,6 +46,15 @@ Friend Module SchedaDiProva
         End Using
     End Function
 
+    ''' <summary>Runs azione, closing each dialog that it opens as its close box does (Cancel).</summary>
+    Friend Sub ChiudendoIDialoghi(ByVal azione As Action)
+        Using t As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+            t.Start()
+            azione()
+        End Using
+    End Sub
+
     Friend Sub Attendi(ByVal condizione As Func(Of Boolean), Optional ByVal secondi As Integer = 10)
         Dim fine = DateTime.Now.AddSeconds(secondi)
         Do Until condizione()
