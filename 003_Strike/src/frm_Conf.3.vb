@@ -123,6 +123,10 @@ Partial Public Class frm_Conf
         If KryptonMessageBox.Show("Vuoi salvare le modifiche apportate prima di uscire?", "Salvataggio", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
             SalvaConfig()
         End If
+        ' The IO panel's thread posts to the controls, so it ends before they are disposed.
+        Dim thr As Threading.Thread = _thr_RefreshIO
+        _thr_RefreshIO = Nothing
+        If thr IsNot Nothing Then thr.Join()
 
     End Sub
 

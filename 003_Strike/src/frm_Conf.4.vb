@@ -165,33 +165,37 @@ Partial Public Class frm_Conf
         Else
             Panel_IO.Enabled = False
             _laser.StopRefreshIO()
-            _thr_RefreshIO.Abort()
+            _thr_RefreshIO = Nothing
         End If
     End Sub
     ''' <summary>
-    ''' This polls every 10 ms until the thread is stopped. Each flag mirrors one board signal.
+    ''' This polls every 10 ms until _thr_RefreshIO is no longer this thread. Each flag mirrors one
+    ''' board signal, set on the form's thread.
     ''' </summary>
     Private Sub _refreshIO()
-        Do While True
-            Flag_Interlock1.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.Interlock1)
-            Flag_Interlock2.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.Interlock2)
-            Flag_Interlock3.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.Interlock3)
-            Flag_Interlock4.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.Interlock4)
-            Flag_UserIn1.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_in1)
-            Flag_UserIn2.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_in2)
-            Flag_UserIn3.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_in3)
-            Flag_UserIn4.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_in4)
-            ' Output states are read back through the user_out members of the input signal enum.
-            Flag_UserOut1.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_out1)
-            Flag_UserOut2.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_out2)
-            Flag_UserOut3.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_out3)
-            Flag_UserOut4.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_out4)
-            Flag_StartMark.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.StartMark)
-            Flag_UserIn0.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_in0)
-            Flag_JobActive.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.JobActive)
-            Flag_Errore.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.Err)
-            Flag_Busy.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.Busy)
-            Flag_MarkInProgress.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.MarkInProgress)
+        Do While _thr_RefreshIO Is Thread.CurrentThread
+            Me.BeginInvoke(New MethodInvoker(
+                Sub()
+                    Flag_Interlock1.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.Interlock1)
+                    Flag_Interlock2.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.Interlock2)
+                    Flag_Interlock3.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.Interlock3)
+                    Flag_Interlock4.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.Interlock4)
+                    Flag_UserIn1.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_in1)
+                    Flag_UserIn2.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_in2)
+                    Flag_UserIn3.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_in3)
+                    Flag_UserIn4.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_in4)
+                    ' Output states are read back through the user_out members of the input signal enum.
+                    Flag_UserOut1.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_out1)
+                    Flag_UserOut2.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_out2)
+                    Flag_UserOut3.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_out3)
+                    Flag_UserOut4.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_out4)
+                    Flag_StartMark.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.StartMark)
+                    Flag_UserIn0.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.user_in0)
+                    Flag_JobActive.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.JobActive)
+                    Flag_Errore.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.Err)
+                    Flag_Busy.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.Busy)
+                    Flag_MarkInProgress.Checked = _laser.GetEC1000Input(DS4EC1000InputSignal.MarkInProgress)
+                End Sub))
             Thread.Sleep(10)
         Loop
 

@@ -88,6 +88,29 @@ Public Class ConfigTests
         Assert.Equal("127.0.0.1", GetType(frm_Conf).GetField("_laser", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(g).BoardIP)
     End Sub
 
+    ' Issue 18: the IO panel's flags are set on the window's thread. With no board the reads fail, so
+    ' Errore comes on.
+    <Fact>
+    Public Sub FinestraPannelloIO_FlagSulThreadDellaFinestra()
+        Dim f As New frm_Conf(Laser())
+        f.Show()
+        Dim ui = Thread.CurrentThread, altroThread = False
+        Dim errore As ComponentFactory.Krypton.Toolkit.KryptonCheckButton = Controllo(f, "Flag_Errore")
+        AddHandler errore.BackColorChanged, Sub() altroThread = altroThread Or Thread.CurrentThread IsNot ui
+        Dim refresh = Controllo(f, "chk_refreshIO")
+        Dim click = GetType(frm_Conf).GetMethod("chk_refreshIO_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        refresh.Checked = True
+        click.Invoke(f, {refresh, EventArgs.Empty})
+        Attendi(Function()
+                    Application.DoEvents()
+                    Return errore.Checked
+                End Function)
+        refresh.Checked = False
+        click.Invoke(f, {refresh, EventArgs.Empty})
+        f.Dispose()
+        Assert.False(altroThread)
+    End Sub
+
     <Fact>
     Public Sub IlFileFornitoPuntaAllaSchedaLocaleEIlRestoRestaDiDefault()
         DS4Core.DS4Core.FileConfig = Path.Combine(Cartella(), "..", "src", "DS4Config.xml")
