@@ -236,8 +236,7 @@ Partial Public Class frm_main
             num_Width.Value = Laser.Larghezza(indiceObj, globali.UnitaMisura.Millimetri)
             Dim t As TipoOggetto = Laser.Tipo(indiceObj)
             ' Only raster objects carry DPI, so the DS4Raster cast is guarded by the type check.
-            ' The DPI is read from the selected object, not from indiceObj.
-            If t = TipoOggetto.Raster Then num_ImmDpiX.Value = CType(Laser.GetObjSelected, DS4Raster).DPIx
+            If t = TipoOggetto.Raster Then num_ImmDpiX.Value = CType(Laser.GetObj(indiceObj), DS4Raster).DPIx
         End If
     End Sub
     Private Sub num_Height_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles num_Height.KeyDown
@@ -255,7 +254,7 @@ Partial Public Class frm_main
         Else
             num_Height.Value = Laser.Altezza(indiceObj, globali.UnitaMisura.Millimetri)
             Dim t As TipoOggetto = Laser.Tipo(indiceObj)
-            If t = TipoOggetto.Raster Then num_ImmDpiY.Value = CType(Laser.GetObjSelected, DS4Raster).DPIy
+            If t = TipoOggetto.Raster Then num_ImmDpiY.Value = CType(Laser.GetObj(indiceObj), DS4Raster).DPIy
         End If
     End Sub
     Private Sub btn_ScalaDimPerc_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_ScalaDimPerc.Click
@@ -297,7 +296,12 @@ Partial Public Class frm_main
         End If
     End Sub
     Private Sub ModificataRipetizioni(ByVal indiceObj As Integer) Handles Laser.ModificateRipetizioni
-        num_Ripetizioni.Value = Laser.Ripetizioni(indiceObj)
+        If Me.InvokeRequired Then
+            Dim d As New ModificataRipetizioniCallback(AddressOf ModificataRipetizioni)
+            Invoke(d, New Object() {indiceObj})
+        Else
+            num_Ripetizioni.Value = Laser.Ripetizioni(indiceObj)
+        End If
     End Sub
     Private Sub com_ImmDirezioneRaster_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles com_ImmDirezioneRaster.KeyDown
         Dim c As Drawing.Color

@@ -23,6 +23,7 @@ Partial Public Class frm_main
     Private Delegate Sub ModificataPosizioneXCallback(ByVal IndiceObj As Integer)
     Private Delegate Sub ModificataPosizioneYCallback(ByVal IndiceObj As Integer)
     Private Delegate Sub ModificataRotazioneCallback(ByVal IndiceObj As Integer)
+    Private Delegate Sub ModificataRipetizioniCallback(ByVal IndiceObj As Integer)
 
 #End Region
 

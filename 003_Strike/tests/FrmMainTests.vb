@@ -81,4 +81,48 @@ Public Class FrmMainTests
         End Try
     End Sub
 
+    ''' <summary>Runs prova on frm_main opened with no board (its settings file in a new folder) and its Laser.</summary>
+    Private Shared Sub SenzaScheda(ByVal prova As Action(Of frm_main, DS4Core.DS4Core, String))
+        Dim dir = Path.Combine(Path.GetTempPath(), "main-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        DS4Core.DS4Core.FileConfig = Path.Combine(dir, "config.xml")
+        File.WriteAllText(DS4Core.DS4Core.FileConfig, "<DS4Config><BoardIP>127.0.0.1</BoardIP><BoardPort>" & PortaLibera() & "</BoardPort></DS4Config>")
+        Dim frm As New frm_main()
+        Try
+            frm.Show()
+            prova(frm, GetType(frm_main).GetProperty("Laser", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), dir)
+        Finally
+            frm.Dispose()
+            DS4Core.DS4Core.FileConfig = Nothing
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    ' Issue 18: a size change on an image that is not the selected object shows that image's DPI, and
+    ' repetitions changed from another thread are shown on the form's thread.
+    <Fact>
+    Public Sub PannelloOggetto_DpiDellOggettoCambiatoERipetizioniDaAltroThread()
+        SenzaScheda(
+            Sub(frm, laser, dir)
+                File.WriteAllText(Path.Combine(dir, "sq.plt"), "IN;SP1;PU0,0;PD400,0,400,400,0,400,0,0;")
+                laser.NuovoOggetto(Path.Combine(dir, "sq.plt"), DS4Core.TipoOggetto.Standard)
+                Using b As New Bitmap(40, 20)
+                    b.Save(Path.Combine(dir, "grigio.png"), Imaging.ImageFormat.Png)
+                End Using
+                laser.NuovoOggetto(Path.Combine(dir, "grigio.png"), DS4Core.TipoOggetto.Standard)
+                frm.List_Obj.SelectedIndex = 0
+                laser.Larghezza(1, Globali.UnitaMisura.Millimetri) = 10   ' 40 x 20 pixels on 10 x 5 mm
+                Assert.Equal({101.6D, 101.6D}, {frm.num_ImmDpiX.Value, frm.num_ImmDpiY.Value})
+                Dim ui = Thread.CurrentThread, altroThread = False
+                AddHandler frm.num_Ripetizioni.ValueChanged, Sub() altroThread = altroThread Or Thread.CurrentThread IsNot ui
+                Dim t As New Thread(Sub() laser.Ripetizioni(0) = 3)
+                t.Start()
+                Do While t.IsAlive
+                    Application.DoEvents()
+                Loop
+                Assert.Equal(3D, frm.num_Ripetizioni.Value)
+                Assert.False(altroThread)
+            End Sub)
+    End Sub
+
 End Class
