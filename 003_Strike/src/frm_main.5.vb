@@ -239,7 +239,10 @@ Partial Public Class frm_main
     ''' The header text is set directly because renaming does not rebuild the tab list here.
     ''' </summary>
     Private Sub Tab_Layer_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Tab_Layer.MouseDoubleClick
-        Laser.NomeLayerSelected = KryptonInputBox.Show("Inserire nome Layer", Laser.NomeLayerSelected, Laser.NomeLayerSelected)
+        Dim nome As String = KryptonInputBox.Show("Inserire nome Layer", Laser.NomeLayerSelected, Laser.NomeLayerSelected)
+        ' The box gives an empty name when it is cancelled: the layer keeps its name.
+        If nome = "" Then Exit Sub
+        Laser.NomeLayerSelected = nome
         Tab_Layer.TabPages.Item(Laser.LayerSelected).Text = Laser.NomeLayerSelected
     End Sub
 

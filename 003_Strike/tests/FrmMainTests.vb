@@ -125,4 +125,15 @@ Public Class FrmMainTests
             End Sub)
     End Sub
 
+    ' Issue 18: renaming a layer and cancelling the box leaves its name.
+    <Fact>
+    Public Sub Layer_RinominaAnnullataLasciaIlNome()
+        SenzaScheda(
+            Sub(frm, laser, dir)
+                Dim nome = laser.NomeLayerSelected
+                ChiudendoIDialoghi(Sub() GetType(frm_main).GetMethod("Tab_Layer_MouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {frm.Tab_Layer, New MouseEventArgs(MouseButtons.Left, 2, 10, 5, 0)}))
+                Assert.Equal({nome, nome}, {laser.NomeLayerSelected, frm.Tab_Layer.TabPages(0).Text})
+            End Sub)
+    End Sub
+
 End Class
