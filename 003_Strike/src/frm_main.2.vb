@@ -259,7 +259,8 @@ Partial Public Class frm_main
 
         ' ShowDialog blocks until the login form closes, and its text box is read afterwards.
         frm_login.ShowDialog()
-        If (frm_login.txt_Password.Text = My.Settings.PasswordConfigurazione) Then
+        ' String.Equals, as without the setting (Nothing) an empty box must not open it either.
+        If String.Equals(frm_login.txt_Password.Text, My.Settings.PasswordConfigurazione) Then
             ' The configuration form gets the same Laser instance and opens modeless.
             Dim frm_conf As New frm_Conf(Laser)
             frm_conf.Show()

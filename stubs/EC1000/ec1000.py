@@ -295,7 +295,7 @@ class Stream(Channel):
         else:
             BOARD.run_job(data)
         if opcode & WAIT_FOR_ACK:
-            self.request.sendall(bytes(BOARD.alive_bytes))
+            self.request.sendall(struct.pack("<I", 0))
 
 
 class Priority(Channel):
