@@ -42,6 +42,25 @@ namespace CalriNo.LECSession.Tests
 			return oSession;
 		}
 
+		/// <summary>
+		/// Logs a new session without keep-alive into a board of three listeners that take the
+		/// connections and never answer.
+		/// </summary>
+		private static Session LoginToSilentBoard(out TcpListener[] paoBoard)
+		{
+			int iPort = Board.FreePorts(3);
+			paoBoard = new TcpListener[3];
+			for (int i = 0; i < paoBoard.Length; i++)
+			{
+				paoBoard[i] = new TcpListener(IPAddress.Loopback, iPort + i);
+				paoBoard[i].Start();
+			}
+			Session oSession = new Session();
+			oSession.KeepAliveRetryTime = 0;
+			Assert.Equal(Success, oSession.loginSession("127.0.0.1", "127.0.0.1", iPort, Wait));
+			return oSession;
+		}
+
 		[Fact]
 		public void LoginOpensFourChannelsAndLogoutSendsTerminate()
 		{
@@ -195,18 +214,10 @@ namespace CalriNo.LECSession.Tests
 		[Fact]
 		public void EventWhoseHeaderComesInTwoPiecesIsRaised()
 		{
-			int iPort = Board.FreePorts(3);
-			TcpListener[] aoBoard = new TcpListener[3];
-			for (int i = 0; i < aoBoard.Length; i++)
-			{
-				aoBoard[i] = new TcpListener(IPAddress.Loopback, iPort + i);
-				aoBoard[i].Start();
-			}
-			Session oSession = new Session();
-			oSession.KeepAliveRetryTime = 0;
+			TcpListener[] aoBoard;
+			Session oSession = LoginToSilentBoard(out aoBoard);
 			BlockingCollection<uint> oEvents = new BlockingCollection<uint>();
 			oSession.OnMessageEvent += (high, low) => oEvents.Add(high);
-			Assert.Equal(Success, oSession.loginSession("127.0.0.1", "127.0.0.1", iPort, Wait));
 			using (TcpClient oEventChannel = aoBoard[2].AcceptTcpClient())
 			{
 				TransmitPacket oPacket = new TransmitPacket();
@@ -252,7 +263,8 @@ namespace CalriNo.LECSession.Tests
 		[Fact]
 		public void KeepAliveLossRaisesConnectionEventFalse()
 		{
-			using (Board oBoard = Board.Start("--ftp-port", "0", "--alive-replies", "1"))
+			// Logs in to a board that answers only its first keep-alive, and waits for the loss to be raised.
+			Func<Board, int, Session> oLoginUntilLost = (oBoard, iMilliseconds) =>
 			{
 				Session oSession = new Session();
 				oSession.KeepAliveRetryTime = 2;
@@ -260,22 +272,19 @@ namespace CalriNo.LECSession.Tests
 				ManualResetEvent oLost = new ManualResetEvent(false);
 				oSession.OnConnectionEvent += (name, connected) => { if (!connected) oLost.Set(); };
 				Assert.Equal(Success, oSession.loginSession("127.0.0.1", "127.0.0.1", oBoard.Port, Wait));
-				Assert.True(oLost.WaitOne(10000));
+				Assert.True(oLost.WaitOne(iMilliseconds));
+				return oSession;
+			};
+			using (Board oBoard = Board.Start("--ftp-port", "0", "--alive-replies", "1"))
+			{
+				Session oSession = oLoginUntilLost(oBoard, 10000);
 				oBoard.WaitLog("[P+3 alive]", "(not answered)");
 				Assert.False(oSession.SessionActive);
 			}
 			// Ten replies' worth of bytes queued at once are all read in one pass, so they do not keep a
 			// link that answers no more alive for ten more seconds.
 			using (Board oBoard = Board.Start("--ftp-port", "0", "--alive-replies", "1", "--alive-bytes", "40"))
-			{
-				Session oSession = new Session();
-				oSession.KeepAliveRetryTime = 2;
-				oSession.HeartbeatPeriod = 1;
-				ManualResetEvent oLost = new ManualResetEvent(false);
-				oSession.OnConnectionEvent += (name, connected) => { if (!connected) oLost.Set(); };
-				Assert.Equal(Success, oSession.loginSession("127.0.0.1", "127.0.0.1", oBoard.Port, Wait));
-				Assert.True(oLost.WaitOne(7000));
-			}
+				oLoginUntilLost(oBoard, 7000);
 		}
 
 		[Fact]
@@ -313,17 +322,9 @@ namespace CalriNo.LECSession.Tests
 		[Fact]
 		public void SendBeyondFivePendingIsBufferFull()
 		{
-			// A board that takes the connections and never answers, so every send waits for its ack.
-			int iPort = Board.FreePorts(3);
-			TcpListener[] aoSilent = new TcpListener[3];
-			for (int i = 0; i < aoSilent.Length; i++)
-			{
-				aoSilent[i] = new TcpListener(IPAddress.Loopback, iPort + i);
-				aoSilent[i].Start();
-			}
-			Session oSession = new Session();
-			oSession.KeepAliveRetryTime = 0;
-			Assert.Equal(Success, oSession.loginSession("127.0.0.1", "127.0.0.1", iPort, Wait));
+			// The board never answers, so every send waits for its ack.
+			TcpListener[] aoSilent;
+			Session oSession = LoginToSilentBoard(out aoSilent);
 			uint uiAckOpcode = (uint)StreamDataPacketIDs.SendStreamDataWaitForACK;
 			byte[] abyteJob = new byte[16];
 			Thread[] aoPending = new Thread[6];

@@ -30,12 +30,7 @@ Partial Public Class frm_main
             ' last query.
             If (GetAsyncKeyState(Keys.F9) <> 0) Then
 
-                Try
-                    ' As with the buttons, a failed run is shown to the operator, and the keys keep working.
-                    Laser.EseguiOggetto(Laser.ObjectSelected)
-                Catch ex As Exception
-                    Me.Invoke(New MethodInvoker(Sub() KryptonMessageBox.Show(ex.Message, "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)))
-                End Try
+                EseguiTasto(Sub() Laser.EseguiOggetto(Laser.ObjectSelected))
                 ' Waits for release, or the loop would call EseguiOggetto again every 50 ms while
                 ' F9 is held.
                 While (GetAsyncKeyState(Keys.F9) <> 0)
@@ -47,11 +42,7 @@ Partial Public Class frm_main
 
             If (GetAsyncKeyState(Keys.F10) <> 0) Then
 
-                Try
-                    Laser.EseguiLayer(Laser.LayerSelected)
-                Catch ex As Exception
-                    Me.Invoke(New MethodInvoker(Sub() KryptonMessageBox.Show(ex.Message, "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)))
-                End Try
+                EseguiTasto(Sub() Laser.EseguiLayer(Laser.LayerSelected))
                 While (GetAsyncKeyState(Keys.F10) <> 0)
                     Thread.Sleep(50)
                 End While
@@ -60,11 +51,7 @@ Partial Public Class frm_main
 
             If (GetAsyncKeyState(Keys.F11) <> 0) Then
 
-                Try
-                    Laser.Ingombro()
-                Catch ex As Exception
-                    Me.Invoke(New MethodInvoker(Sub() KryptonMessageBox.Show(ex.Message, "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)))
-                End Try
+                EseguiTasto(Sub() Laser.Ingombro())
                 While (GetAsyncKeyState(Keys.F11) <> 0)
                     Thread.Sleep(50)
                 End While
@@ -177,6 +164,18 @@ Partial Public Class frm_main
 
         End While
 
+    End Sub
+
+    ''' <summary>
+    ''' Runs a key's action on the polling thread. As with the buttons, a failed run is shown to the
+    ''' operator, and the keys keep working.
+    ''' </summary>
+    Private Sub EseguiTasto(ByVal azione As Action)
+        Try
+            azione()
+        Catch ex As Exception
+            Me.Invoke(New MethodInvoker(Sub() KryptonMessageBox.Show(ex.Message, "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)))
+        End Try
     End Sub
 #End Region
 

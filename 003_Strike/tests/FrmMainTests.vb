@@ -42,43 +42,33 @@ Public Class FrmMainTests
     ' edits stay on the first object.
     <Fact>
     Public Sub Penne_AltroOggettoDopoModificaOColonnaSelezionata()
-        Dim dir = Path.Combine(Path.GetTempPath(), "penne-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        DS4Core.DS4Core.FileConfig = Path.Combine(dir, "config.xml")
-        File.WriteAllText(DS4Core.DS4Core.FileConfig, "<DS4Config><BoardIP>127.0.0.1</BoardIP><BoardPort>" & PortaLibera() & "</BoardPort></DS4Config>")
-        Dim frm As New frm_main()
-        Try
-            frm.Show()
-            Dim laser As DS4Core.DS4Core = GetType(frm_main).GetProperty("Laser", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm)
-            File.WriteAllText(Path.Combine(dir, "sq.plt"), "IN;SP1;PU0,0;PD400,0,400,400,0,400,0,0;SP2;PU100,100;PD300,300;")
-            laser.NuovoOggetto(Path.Combine(dir, "sq.plt"), DS4Core.TipoOggetto.Standard)
-            Using b As New Bitmap(40, 20)
-                b.Save(Path.Combine(dir, "grigio.png"), Imaging.ImageFormat.Png)
-            End Using
-            laser.NuovoOggetto(Path.Combine(dir, "grigio.png"), DS4Core.TipoOggetto.Standard)
-            Dim g = frm.list_Penne
-            frm.List_Obj.SelectedIndex = 0
-            g.CurrentCell = g.Rows(0).Cells(3)
-            g.BeginEdit(True)
-            g.EditingControl.Text = "75"
-            g.EndEdit()
-            g.CurrentCell = g.Rows(1).Cells(1)
-            GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(1, 1)})
-            frm.List_Obj.SelectedIndex = 1
-            Assert.Equal(256, g.Rows.Count)
-            frm.List_Obj.SelectedIndex = 0
-            g.Columns(3).Selected = True
-            frm.List_Obj.SelectedIndex = 1
-            Assert.Equal(256, g.Rows.Count)
-            frm.List_Obj.SelectedIndex = 0
-            Assert.Equal({"75", "False"}, {g.Rows(0).Cells(3).Value.ToString(), g.Rows(1).Cells(1).Value.ToString()})
-            Assert.Equal(75.0, laser.GetObjSelected().Penna(0).Potenza)
-            Assert.False(laser.GetObjSelected().Penna(1).Abilitata)
-        Finally
-            frm.Dispose()
-            DS4Core.DS4Core.FileConfig = Nothing
-            Directory.Delete(dir, True)
-        End Try
+        SenzaScheda(
+            Sub(frm, laser, dir)
+                File.WriteAllText(Path.Combine(dir, "sq.plt"), "IN;SP1;PU0,0;PD400,0,400,400,0,400,0,0;SP2;PU100,100;PD300,300;")
+                laser.NuovoOggetto(Path.Combine(dir, "sq.plt"), DS4Core.TipoOggetto.Standard)
+                Using b As New Bitmap(40, 20)
+                    b.Save(Path.Combine(dir, "grigio.png"), Imaging.ImageFormat.Png)
+                End Using
+                laser.NuovoOggetto(Path.Combine(dir, "grigio.png"), DS4Core.TipoOggetto.Standard)
+                Dim g = frm.list_Penne
+                frm.List_Obj.SelectedIndex = 0
+                g.CurrentCell = g.Rows(0).Cells(3)
+                g.BeginEdit(True)
+                g.EditingControl.Text = "75"
+                g.EndEdit()
+                g.CurrentCell = g.Rows(1).Cells(1)
+                GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(1, 1)})
+                frm.List_Obj.SelectedIndex = 1
+                Assert.Equal(256, g.Rows.Count)
+                frm.List_Obj.SelectedIndex = 0
+                g.Columns(3).Selected = True
+                frm.List_Obj.SelectedIndex = 1
+                Assert.Equal(256, g.Rows.Count)
+                frm.List_Obj.SelectedIndex = 0
+                Assert.Equal({"75", "False"}, {g.Rows(0).Cells(3).Value.ToString(), g.Rows(1).Cells(1).Value.ToString()})
+                Assert.Equal(75.0, laser.GetObjSelected().Penna(0).Potenza)
+                Assert.False(laser.GetObjSelected().Penna(1).Abilitata)
+            End Sub)
     End Sub
 
     ''' <summary>Runs prova on frm_main opened with no board (its settings file in a new folder) and its Laser.</summary>
