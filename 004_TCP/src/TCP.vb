@@ -50,9 +50,6 @@ Public Class TCPclient
             Return ""
         End Try
 
-        Dim ris As String
-        ris = ""
-
         _cln.ReceiveTimeout = -1
         ' This polls every 100 ms with no limit, so the call blocks until the peer sends
         ' something.
@@ -68,8 +65,7 @@ Public Class TCPclient
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
-        ris = System.Text.Encoding.ASCII.GetString(Arr, 0, Arr.Length)
-        Return ris
+        Return System.Text.Encoding.ASCII.GetString(Arr, 0, Arr.Length)
 
     End Function
 
