@@ -172,7 +172,7 @@ Public Class TCPserver
                             ' when the peer closes, leaves zero and is handled as a disconnect.
                             b(0) = 0
                             _srv.Receive(b, 1, SocketFlags.Partial)
-                            If b(0) = "0" Then
+                            If b(0) = 0 Then
                                 _repThreadReceive = False
                                 _srv.Close()
                                 ' The socket is closed and, unless Disconnect stopped the
