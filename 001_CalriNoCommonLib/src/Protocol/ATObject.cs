@@ -77,7 +77,7 @@ namespace CalriNo.CommonLib.Protocol
 			{
 				// This sums the ExecutionTime of each mark and jump. It is zero until
 				// ProcessCommands has run, and Clear resets it.
-				return (uint)totalExecutionTime;
+				return totalExecutionTime;
 			}
 		}
 		
@@ -426,7 +426,7 @@ namespace CalriNo.CommonLib.Protocol
 					case LECOpcodes.JumpAbsEx:
 						// Slot 0 is a new delay slot. X, Y and Z then sit at 1..6 as low/high
 						// 16-bit word pairs.
-						oCommand.Parameters.Insert( 0, (IComparable) 0 );
+						oCommand.Parameters.Insert( 0, 0 );
 						// Five parameters after the insert means a 2D move, so Z is padded with
 						// two zero words. This keeps indices 5 and 6 valid for CalcLength.
 						if ( oCommand.Parameters.Count == 5 )
@@ -511,7 +511,7 @@ namespace CalriNo.CommonLib.Protocol
 								// The delay scales linearly with jump length below the limit, from
 								// the vari delay up to the jump delay. For example, jump 500, vari
 								// 100, limit 200 and length 50 give 100 + 50 * 400 / 200 = 200.
-								sDelay = (short) ( poMarkJumpParams.sVariJumpDelay + (long) lLength * 
+								sDelay = (short) ( poMarkJumpParams.sVariJumpDelay + lLength * 
 									( (long) poMarkJumpParams.sJumpDelay - 
 									(long) poMarkJumpParams.sVariJumpDelay ) / 
 									( (long) poMarkJumpParams.sVariJumpDelayLimit ) );
@@ -540,7 +540,7 @@ namespace CalriNo.CommonLib.Protocol
 							// delay, and a partial step counts as a full one. For example, length
 							// 1000, step 300, period 10 and delay 50 give 3*10 + 50 = 80, plus 10
 							// for the remainder, so 90.
-							oCommand.ExecutionTime = (uint) (((long) lLength /  uiMarkStepSize) * uiMarkStepPeriod + sDelay);
+							oCommand.ExecutionTime = (uint) ((lLength /  uiMarkStepSize) * uiMarkStepPeriod + sDelay);
 							if ((uint) lLength % uiMarkStepSize != 0)
 								oCommand.ExecutionTime += uiMarkStepPeriod;
 						}
@@ -623,7 +623,7 @@ namespace CalriNo.CommonLib.Protocol
 							if ((lLength != 0) && poMarkJumpParams.bVariJumpDelayFlag && 
 								(lLength < poMarkJumpParams.sVariJumpDelayLimit))
 							{
-								sDelay = (short) ( poMarkJumpParams.sVariJumpDelay + (long) lLength * 
+								sDelay = (short) ( poMarkJumpParams.sVariJumpDelay + lLength * 
 									( (long) poMarkJumpParams.sJumpDelay - 
 									(long) poMarkJumpParams.sVariJumpDelay ) / 
 									( (long) poMarkJumpParams.sVariJumpDelayLimit ) );
@@ -648,7 +648,7 @@ namespace CalriNo.CommonLib.Protocol
 							oCommand.ExecutionTime = (uint) sDelay;
 						else
 						{
-							oCommand.ExecutionTime = (uint) (((long) lLength /  uiMarkStepSize) * uiMarkStepPeriod + sDelay);
+							oCommand.ExecutionTime = (uint) ((lLength /  uiMarkStepSize) * uiMarkStepPeriod + sDelay);
 							if ((uint) lLength % uiMarkStepSize != 0)
 								oCommand.ExecutionTime += uiMarkStepPeriod;
 						}

@@ -941,9 +941,9 @@ namespace CalriNo.CommonLib.Protocol
 				    // Only "7bit", compared without case, selects 7 bit; every other text,
 				    // including typos, selects 8 bit.
 				    if (pxmlRead.Value.ToLower().CompareTo("7bit") == 0)
-					LaserPowerMode = (UInt16)1; // 7 Bit
+					LaserPowerMode = 1; // 7 Bit
 				    else
-					LaserPowerMode = (UInt16)0; // 8 Bit
+					LaserPowerMode = 0; // 8 Bit
 				}
 				break;
 			    case "LsrPwrPort":

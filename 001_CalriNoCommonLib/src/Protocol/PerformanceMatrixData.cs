@@ -315,7 +315,7 @@ namespace CalriNo.CommonLib.Protocol
 
 		public string ToXML( uint puiTabIndent )
 		{
-			return XmlHelper.ToXML( this, (uint)puiTabIndent, false );
+			return XmlHelper.ToXML( this, puiTabIndent, false );
 		}
 
 
@@ -344,15 +344,15 @@ namespace CalriNo.CommonLib.Protocol
 			string strIndent = XmlHelper.Indent( puiTabIndent );
 
 			poWrite.WriteWhitespace( "\r\n" + strIndent + "\t" );
-			poWrite.WriteElementString( "LaserPower", Convert.ToString( (double)this.LaserPowerPercent, usCulture ) );
+			poWrite.WriteElementString( "LaserPower", Convert.ToString( this.LaserPowerPercent, usCulture ) );
 			poWrite.WriteWhitespace( "\r\n" + strIndent + "\t" );
-			poWrite.WriteElementString( "LaserPowerComp", Convert.ToString( (double)this.LaserPowerCompPercent, usCulture ) );
+			poWrite.WriteElementString( "LaserPowerComp", Convert.ToString( this.LaserPowerCompPercent, usCulture ) );
 			poWrite.WriteWhitespace( "\r\n" + strIndent + "\t" );
-			poWrite.WriteElementString( "Period", Convert.ToString( (double)this.PeriodPercent, usCulture ) );
+			poWrite.WriteElementString( "Period", Convert.ToString( this.PeriodPercent, usCulture ) );
 			poWrite.WriteWhitespace( "\r\n" + strIndent + "\t" );
-			poWrite.WriteElementString( "PulseWidth", Convert.ToString( (double)this.PulseWidthPercent, usCulture ) );
+			poWrite.WriteElementString( "PulseWidth", Convert.ToString( this.PulseWidthPercent, usCulture ) );
 			poWrite.WriteWhitespace( "\r\n" + strIndent + "\t" );
-			poWrite.WriteElementString( "MarkSpeed", Convert.ToString( (double)this.MarkSpeedPercent, usCulture ) );
+			poWrite.WriteElementString( "MarkSpeed", Convert.ToString( this.MarkSpeedPercent, usCulture ) );
 			poWrite.WriteWhitespace( "\r\n" + strIndent + "\t" );
 			// Int16 has no decimal separator, so the current culture cannot change this text.
 			poWrite.WriteElementString( "XOffset", XOffset.ToString() );
