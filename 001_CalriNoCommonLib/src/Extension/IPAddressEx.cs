@@ -47,9 +47,7 @@ namespace CalriNo.CommonLib.Extension
                 }
                 IPHostEntry oHostEntry = Dns.GetHostEntry(strHost);
 
-                IPAddress[] IpAddresses1 = oHostEntry.AddressList;
-
-                return IpAddresses1;
+                return oHostEntry.AddressList;
             }
         }
 

@@ -97,12 +97,9 @@ namespace CalriNo.CommonLib.General
 		public int IndexOf( string pstrId )
 		{
 			Int32 iId;
-			int i;
 
 			iId = SharedArrayList.CalcId( pstrId );
-			i = IndexOf( iId );
-
-			return i;
+			return IndexOf( iId );
 		}
 
 		public int IndexOf(Int32 piId)
@@ -126,12 +123,9 @@ namespace CalriNo.CommonLib.General
 		public int Add( object poValue, string pstrId )
 		{
 			Int32 iId;
-			int i;
 
 			iId = SharedArrayList.CalcId( pstrId );
-			i = Add( poValue, iId );
-
-			return i;
+			return Add( poValue, iId );
 		}
 
 		/// <summary>
@@ -169,12 +163,9 @@ namespace CalriNo.CommonLib.General
 		public int Add( string pstrId )
 		{
 			Int32 iId;
-			int i;
 
 			iId = SharedArrayList.CalcId( pstrId );
-			i = Add( iId );
-
-			return i;
+			return Add( iId );
 		}
 
 		/// <summary>

@@ -758,8 +758,7 @@ namespace CalriNo.CommonLib.Protocol
 				{
 					// Each parameter is assumed to be a single 16-bit word, matching what ToBytes
 					// writes.
-					int iSize = 2 + (Parameters.Count * sizeof(short));
-					return iSize;
+					return 2 + (Parameters.Count * sizeof(short));
 				}
 				else 
 				{

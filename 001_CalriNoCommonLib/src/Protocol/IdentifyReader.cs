@@ -114,45 +114,38 @@ namespace CalriNo.CommonLib.Protocol
 							{
 								if (strVersion.CompareTo(new AdminConfigData().Type) == 0)
 								{
-									AdminConfigData ConfigData = new AdminConfigData();
-									return ConfigData;
+									return new AdminConfigData();
 								}
 								
 								if (strVersion.CompareTo(new ControlConfigReader().Type) == 0)
 								{
-									ControlConfigReader ConfigData = new ControlConfigReader();
-									return ConfigData;
+									return new ControlConfigReader();
 
 								}
 								
 								if (strVersion.CompareTo(new LaserConfigReader().Type) == 0)
 								{
-									LaserConfigReader ConfigData = new LaserConfigReader();
-									return ConfigData;
+									return new LaserConfigReader();
 								}
 								
 								if (strVersion.CompareTo(new LensConfigReader().Type) == 0)
 								{
-									LensConfigReader ConfigData = new LensConfigReader();
-									return ConfigData;
+									return new LensConfigReader();
 								}
 
 								if (strVersion.CompareTo(new CorrTableReader().Type) == 0)
 								{
-									CorrTableReader ConfigData = new CorrTableReader();
-									return ConfigData;
+									return new CorrTableReader();
 								}
 
 								if (strVersion.CompareTo(new UserConfigReader().Type) == 0)
 								{
-									UserConfigReader ConfigData = new UserConfigReader();
-									return ConfigData;
+									return new UserConfigReader();
 								}
 								
 								if (strVersion.CompareTo(new PerformanceMatrixData().Type) == 0)
 								{
-									PerformanceMatrixData ConfigData = new PerformanceMatrixData();
-									return ConfigData;
+									return new PerformanceMatrixData();
 								}
 
 								return null;
