@@ -15,9 +15,7 @@ namespace CalriNo.CommonLib.General
 		/// </summary>
 		public static string GetErrorCodeDescription(UInt32 value)
 		{
-			UInt32 nCode = value;
-
-			switch(nCode)
+			switch(value)
 			{
 				case   0: return  "Success.\n"; 
 				case   1: return  "ERROR: - TCP/IP networking access was denied.\n"; 
@@ -147,9 +145,7 @@ namespace CalriNo.CommonLib.General
 		/// </summary>
 		public static string GetServerErrorCodeDescription(UInt32 value)
 		{
-			UInt32 nCode = value;
-
-			switch(nCode)
+			switch(value)
 			{
 				case 0: return "Success.\n"; 
 				case 1: return "EC1000: ERROR OutOfMemory, too many jobs queued in the LoopJobEngine. Last Job ignored."; 

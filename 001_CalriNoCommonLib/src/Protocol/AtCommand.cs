@@ -842,9 +842,7 @@ namespace CalriNo.CommonLib.Protocol
 			// Maps the legacy numeric opcodes. Several codes collapse onto one controller opcode,
 			// for example 3 to 6 all become MarkAbs. Codes marked Skip have no controller command,
 			// and anything outside 0..30 is Unknown.
-			int iValue = piOpcodeValue;
-
-			switch (iValue)
+			switch (piOpcodeValue)
 			{
 				case 0:
 					//Jump To
@@ -945,9 +943,7 @@ namespace CalriNo.CommonLib.Protocol
 		{
 			// Maps wire opcode values to the enumeration; any value not listed returns Unknown.
 			// The high nibble of each value is not used by this method.
-			int iValue = piOpcodeValue;
-
-			switch (iValue)
+			switch (piOpcodeValue)
 			{
 				case 0x0004:
 					return LECOpcodes.RegisterData;
@@ -1155,9 +1151,7 @@ namespace CalriNo.CommonLib.Protocol
 		{
 			// Matching is exact and case-sensitive; a null string reaches no case and returns
 			// Unknown.
-			string strValue = pstrOpcodeValue;
-
-			switch (strValue)
+			switch (pstrOpcodeValue)
 			{
 					//control commands
 				case "JumpAbs":
@@ -1329,9 +1323,7 @@ namespace CalriNo.CommonLib.Protocol
 		{
 			// Checks the extended names first and then falls back to ToOpcode, so a name present
 			// in both tables resolves to this table's opcode.
-			string strValue = pstrOpcodeValue;
-
-			switch (strValue)
+			switch (pstrOpcodeValue)
 			{
 					//control commands
 				case "JumpRel":
@@ -1421,8 +1413,7 @@ namespace CalriNo.CommonLib.Protocol
 		/// </summary>
 		public static LECOpcodes ToOpcode(WinLaseOpcodes poAppOps)
 		{
-			WinLaseOpcodes sOps = poAppOps;
-			switch (sOps)
+			switch (poAppOps)
 			{
 				case WinLaseOpcodes.JumpAbs:
 					return LECOpcodes.JumpAbs;
@@ -1532,9 +1523,7 @@ namespace CalriNo.CommonLib.Protocol
 		{
 			// Returns the number of text parameters an opcode takes, not the number of words. 255
 			// marks a variable-length command, and anything not listed returns 0.
-			LECOpcodes opCode = penumOpcode;
-
-			switch (opCode)
+			switch (penumOpcode)
 			{
 					//One parameter commands
 
@@ -1664,9 +1653,7 @@ namespace CalriNo.CommonLib.Protocol
 			// For the opcodes listed here the trailing parameters are optional, so the minimum is
 			// below ParameterCount; for example, a jump can take only x and y. All other opcodes
 			// fall back to the full count.
-			LECOpcodes opCode = penumOpcode;
-
-			switch (opCode)
+			switch (penumOpcode)
 			{
 				case LECOpcodes.SetMarkSpeed:
 				case LECOpcodes.SetJumpSpeed:
@@ -1704,9 +1691,7 @@ namespace CalriNo.CommonLib.Protocol
 		{
 			// Sizes are in bytes and include the two-byte opcode. Any opcode not listed is 4
 			// bytes, which is the opcode plus one word.
-			LECOpcodes opCode = penumOpcode;
-
-			switch (opCode)
+			switch (penumOpcode)
 			{
 				//Control Commands
 				case LECOpcodes.SetMarkSpeed:
