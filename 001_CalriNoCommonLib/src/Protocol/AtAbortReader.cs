@@ -6,9 +6,9 @@ namespace CalriNo.CommonLib.Protocol
 	public class AtAbortReader
 	{
         /// <summary>
-        /// Message ID that identifies this command in the byte protocol (PriorityIDs.Abort).
+        /// Message ID that identifies this command in the byte protocol.
         /// </summary>
-        public static readonly int ID = 1111;
+        public static readonly int ID = (int)PriorityIDs.Abort;
         private AbortReason m_eReason = AbortReason.Job;
 
 		public AtAbortReader()

@@ -4,7 +4,7 @@ namespace CalriNo.CommonLib.Protocol
 {
     public class AtRegistersReader
     {
-        public static readonly int ID = 1118;
+        public static readonly int ID = (int)PriorityIDs.Registers;
         public bool Raw = false;
         private MecFPGARegister registerValue = MecFPGARegister.MecReg_ALL;
 

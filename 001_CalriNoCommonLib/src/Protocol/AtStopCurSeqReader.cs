@@ -5,7 +5,7 @@ namespace CalriNo.CommonLib.Protocol
         /// <summary>
         /// Message ID that identifies this command in the byte protocol.
         /// </summary>
-        public static readonly int ID = 1123;
+        public static readonly int ID = (int)PriorityIDs.StopCurrentSequence;
 
 		public AtStopCurSeqReader()
 		{

@@ -3,9 +3,9 @@ namespace CalriNo.CommonLib.Protocol
 	public class AtSuspendReader
 	{
         /// <summary>
-        /// Message ID that identifies this command in the byte protocol (PriorityIDs.Suspend).
+        /// Message ID that identifies this command in the byte protocol.
         /// </summary>
-        public static readonly int ID = 1116;
+        public static readonly int ID = (int)PriorityIDs.Suspend;
 
 		public AtSuspendReader()
 		{

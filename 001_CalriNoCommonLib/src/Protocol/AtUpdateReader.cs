@@ -9,9 +9,9 @@ namespace CalriNo.CommonLib.Protocol
 	public class AtUpdateReader
 	{
         /// <summary>
-        /// Message ID that identifies this command in the byte protocol (PriorityIDs.Update).
+        /// Message ID that identifies this command in the byte protocol.
         /// </summary>
-        public static readonly int ID = 1115;
+        public static readonly int ID = (int)PriorityIDs.Update;
         private string m_strAdditionalInfo = "";
         protected ArrayList m_lstFilenames = new ArrayList();
 

@@ -105,7 +105,7 @@ namespace CalriNo.CommonLib.Protocol
 
 	public class AtAdjust
 	{
-		public static readonly int	ID = 1113;
+		public static readonly int	ID = (int)PriorityIDs.Adjust;
 		public enum AdjustType {AdjustNone = 0, AdjustRectangle };
 
 		public AtAdjust()
