@@ -2,6 +2,7 @@ using System;
 using System.Collections;
 using System.Runtime.InteropServices;
 using System.Globalization;
+using CalriNo.CommonLib.General;
 
 namespace CalriNo.CommonLib.Protocol
 {
@@ -1744,18 +1745,18 @@ namespace CalriNo.CommonLib.Protocol
 				case LECOpcodes.Segment:
 					// 140 bytes is the opcode, the 64-word name and then 5 further words, which
 					// hold the two unsigned 32-bit values plus one word of padding.
-					return 140;
+					return (int)SizeOfSeg.Header;
 				case LECOpcodes.Sequence:
-					return 6;
+					return (int)SizeOfSeg.Sequence;
 				case LECOpcodes.Using:
 				case LECOpcodes.Stop:
 				case LECOpcodes.Delete:
 				case LECOpcodes.DisableSeg:
 				case LECOpcodes.EnableSeg:
-					return 130;
+					return (int)SizeOfSeg.SeqCmd;
 				case LECOpcodes.Run:
 					// 134 bytes is the opcode, the 64-word name and one 32-bit value.
-					return 134;
+					return (int)SizeOfSeg.SeqRun;
 			}
 			return 4;
 		}
