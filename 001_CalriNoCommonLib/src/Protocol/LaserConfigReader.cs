@@ -868,23 +868,23 @@ namespace CalriNo.CommonLib.Protocol
 				    // set low bit makes the matching signal active low; for example 0x0041 clears
 				    // LaserOnHigh and LaserEnableHigh and leaves the other polarity flags true.
 				    ushort modeFlags = Convert.ToUInt16(pxmlRead.Value, 16);
-				    LaserOnHigh = !Convert.ToBoolean(modeFlags & 0x0001);
-				    LaserOn2High = !Convert.ToBoolean(modeFlags & 0x0002);
-				    LaserMOD1High = !Convert.ToBoolean(modeFlags & 0x0008);
-				    LaserMOD2High = !Convert.ToBoolean(modeFlags & 0x0010);
-				    LaserFPKHigh = !Convert.ToBoolean(modeFlags & 0x0020);
-				    LaserEnableHigh = !Convert.ToBoolean(modeFlags & 0x0040);
-				    LaserPowerDOut = !Convert.ToBoolean(modeFlags & 0x0080);
-				    LaserActive = !Convert.ToBoolean(modeFlags & 0x0100);
+				    LaserOnHigh = !Convert.ToBoolean(modeFlags & LaserConfig.On1Polarity);
+				    LaserOn2High = !Convert.ToBoolean(modeFlags & LaserConfig.On2Polarity);
+				    LaserMOD1High = !Convert.ToBoolean(modeFlags & LaserConfig.Mod1Polarity);
+				    LaserMOD2High = !Convert.ToBoolean(modeFlags & LaserConfig.Mod2Polarity);
+				    LaserFPKHigh = !Convert.ToBoolean(modeFlags & LaserConfig.FPKPolarity);
+				    LaserEnableHigh = !Convert.ToBoolean(modeFlags & LaserConfig.EnablePolarity);
+				    LaserPowerDOut = !Convert.ToBoolean(modeFlags & LaserConfig.PowerDOutPolarity);
+				    LaserActive = !Convert.ToBoolean(modeFlags & LaserConfig.Activate);
 				    // Bit 9 gives the power mode (1 = 7 bit, 0 = 8 bit, as in LsrPwrMode), bits
 				    // 10-11 give LaserOn2Cfg in the range 0-3, and bit 12 gives the power port.
 				    // Bit 0x0004 is not read.
-				    LaserPowerMode = (ushort)((modeFlags & 0x0200) >> 9);
-				    LaserOn2Cfg = (ushort)((modeFlags & 0x0C00) >> 10);
-				    LaserPowerPort = (ushort)((modeFlags & 0x1000) >> 12);
+				    LaserPowerMode = (ushort)((modeFlags & LaserConfig.PowerMode) >> LaserConfig.PowerMode_bit);
+				    LaserOn2Cfg = (ushort)((modeFlags & (LaserConfig.On2Cfg0 | LaserConfig.On2Cfg1)) >> LaserConfig.On2Cfg_bit);
+				    LaserPowerPort = (ushort)((modeFlags & LaserConfig.PowerPort) >> LaserConfig.PowerPort_bit);
 				    // Unlike the bits above, bit 13 is not inverted: a set bit makes LaserOn1Cfg
 				    // true.
-				    LaserOn1Cfg = Convert.ToBoolean(modeFlags & 0x2000);
+				    LaserOn1Cfg = Convert.ToBoolean(modeFlags & LaserConfig.On1Cfg);
 				}
 				break;
 			    case "LENAHigh":
