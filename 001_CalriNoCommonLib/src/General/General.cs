@@ -394,14 +394,14 @@ namespace CalriNo.CommonLib.General
 		public const uint Error_System                    = 105;
         public const uint Error_WorkInProgress            = 106;
         public const uint Error_OutOfMemory               = 107;
-		public uint success              { get { return 0; } }
-		public uint AccessDenied         { get { return 1; } }
-		public uint CommunicationLink    { get { return 2; } }
-		public uint NotConnected         { get { return 3; } }
-		public uint IllegalClientId      { get { return 4; } }
-		public uint InvalidPersistState  { get { return 5; } }
-		public uint ServerNameNotFound   { get { return 8; } }
-		public uint InvalidParameter     { get { return 9; } }
+		public uint success              { get { return Success; } }
+		public uint AccessDenied         { get { return Error_AccessDenied; } }
+		public uint CommunicationLink    { get { return Error_CommunicationLink; } }
+		public uint NotConnected         { get { return Error_NotConnected; } }
+		public uint IllegalClientId      { get { return Error_IllegalClientId; } }
+		public uint InvalidPersistState  { get { return Error_InvalidPersistState; } }
+		public uint ServerNameNotFound   { get { return Error_ServerNameNotFound; } }
+		public uint InvalidParameter     { get { return Error_InvalidParameter; } }
 		public uint Network              { get { return Error_Network; } }
 		public uint DataNotFound         { get { return Error_DataNotFound; } }
 		public uint PathNotFound         { get { return Error_PathNotFound; } }
@@ -454,7 +454,7 @@ namespace CalriNo.CommonLib.General
 		public const uint Error_SendDataFailed    = 8;
 		public const uint Error_FlushDone         = 9;
 		public const uint Error_StartJob          = 10;
-		public uint success              { get { return 0; } }
+		public uint success              { get { return Success; } }
 		public uint OutOfMemory          { get { return Error_OutOfMemory; } }
 		public uint BroadcastHunged      { get { return Error_BroadcastHunged; } }
 		public uint BroadcastRecovered   { get { return Warning_BroadcastRecovered; } }

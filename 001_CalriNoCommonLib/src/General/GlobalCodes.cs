@@ -17,36 +17,36 @@ namespace CalriNo.CommonLib.General
 		{
 			switch(value)
 			{
-				case   0: return  "Success.\n"; 
-				case   1: return  "ERROR: - TCP/IP networking access was denied.\n"; 
-				case   2: return  "ERROR: - Could not establish a connection.\n"; 
-				case   3: return  "ERROR: - Client is not connected to the server.\n"; 
-				case   4: return  "ERROR: - Illegal client identifier.\n"; 
-				case   5: return  "ERROR: - Invalid Persist State.\n"; 
-				case   8: return  "ERROR: - Requested server name is not valid.\n"; 
-				case   9: return  "ERROR: - Bad parameter to a method call.\n"; 
-				case   10: return "ERROR: - TCP/IP networking error.\n"; 
-				case   11: return "ERROR: - Requested data not found in EC1000 device.\n"; 
-				case   12: return "ERROR: - Location of data not found in EC1000 device.\n"; 
-				case   13: return "ERROR: - Access to server file system was denied.\n"; 
-				case   14: return "ERROR: - Access to the client file system was denied or Server is under control of a local pendant.\n"; 
-				case   15: return "ERROR: - XML data type is unknown or error in data format.\n";
-				case   16: return "ERROR: - Internal event processing error.\n"; 
-				case   17: return "ERROR: -  Server is not currently available.\n";
-				case   18: return "ERROR: - Cancelled by user.\n"; 
-				case   19: return "ERROR: -  Server is currently aborting.\n";
-				case   20: return "ERROR: -  Session was aborted.";
-				case   21: return "ERROR: -  License Unavailable.\n";
-				case   22: return "ERROR: -  License Access Denied.\n";
-				case   23: return "ERROR: -  Exception. Internal Client error.\n";
-				case   24: return "ERROR: -  Requested action timed out.\n";
-				case   25: return "ERROR: -  The requested fixed data was empty.\n";
-				case   26: return "ERROR: -  Destination file already exists and over-write not specified.\n";
-				case   27: return "ERROR: -  LaserFile \n";
-				case   28: return "ERROR: -  Server is already connected to another client.\n";
-				case   29: return "ERROR: -  Server is in an error state and unavailable.\n";
-				case   30: return "ERROR: -  Connection Not Found.\n";
-				case   31: return "ERROR: -  Streaming data transmit buffer is full.\n";
+				case ErrorCodes.Success: return  "Success.\n"; 
+				case ErrorCodes.Error_AccessDenied: return  "ERROR: - TCP/IP networking access was denied.\n"; 
+				case ErrorCodes.Error_CommunicationLink: return  "ERROR: - Could not establish a connection.\n"; 
+				case ErrorCodes.Error_NotConnected: return  "ERROR: - Client is not connected to the server.\n"; 
+				case ErrorCodes.Error_IllegalClientId: return  "ERROR: - Illegal client identifier.\n"; 
+				case ErrorCodes.Error_InvalidPersistState: return  "ERROR: - Invalid Persist State.\n"; 
+				case ErrorCodes.Error_ServerNameNotFound: return  "ERROR: - Requested server name is not valid.\n"; 
+				case ErrorCodes.Error_InvalidParameter: return  "ERROR: - Bad parameter to a method call.\n"; 
+				case ErrorCodes.Error_Network: return "ERROR: - TCP/IP networking error.\n"; 
+				case ErrorCodes.Error_DataNotFound: return "ERROR: - Requested data not found in EC1000 device.\n"; 
+				case ErrorCodes.Error_PathNotFound: return "ERROR: - Location of data not found in EC1000 device.\n"; 
+				case ErrorCodes.Error_Access: return "ERROR: - Access to server file system was denied.\n"; 
+				case ErrorCodes.Error_LocalAccess: return "ERROR: - Access to the client file system was denied or Server is under control of a local pendant.\n"; 
+				case ErrorCodes.Error_DataUnknown: return "ERROR: - XML data type is unknown or error in data format.\n";
+				case ErrorCodes.Error_EventHandling: return "ERROR: - Internal event processing error.\n"; 
+				case ErrorCodes.Error_NotAvailable: return "ERROR: -  Server is not currently available.\n";
+				case ErrorCodes.Error_CancelByUser: return "ERROR: - Cancelled by user.\n"; 
+				case ErrorCodes.Error_Aborting: return "ERROR: -  Server is currently aborting.\n";
+				case ErrorCodes.Error_Aborted: return "ERROR: -  Session was aborted.";
+				case ErrorCodes.Error_LicenseUnavailable: return "ERROR: -  License Unavailable.\n";
+				case ErrorCodes.Error_LicenseAccessDenied: return "ERROR: -  License Access Denied.\n";
+				case ErrorCodes.Error_Exception: return "ERROR: -  Exception. Internal Client error.\n";
+				case ErrorCodes.Error_Timeout: return "ERROR: -  Requested action timed out.\n";
+				case ErrorCodes.Error_NoData: return "ERROR: -  The requested fixed data was empty.\n";
+				case ErrorCodes.Error_DataExists: return "ERROR: -  Destination file already exists and over-write not specified.\n";
+				case ErrorCodes.Error_LaserFile: return "ERROR: -  LaserFile \n";
+				case ErrorCodes.Error_RemoteAccess: return "ERROR: -  Server is already connected to another client.\n";
+				case ErrorCodes.Error_StateError: return "ERROR: -  Server is in an error state and unavailable.\n";
+				case ErrorCodes.Error_NotFound: return "ERROR: -  Connection Not Found.\n";
+				case ErrorCodes.Error_Buffer_Full: return "ERROR: -  Streaming data transmit buffer is full.\n";
 				// The fallback keeps the raw number visible, for example 42 becomes "ERROR: 42".
 				default:	return "ERROR: "+value.ToString();
 			}
@@ -147,16 +147,16 @@ namespace CalriNo.CommonLib.General
 		{
 			switch(value)
 			{
-				case 0: return "Success.\n"; 
-				case 1: return "EC1000: ERROR OutOfMemory, too many jobs queued in the LoopJobEngine. Last Job ignored."; 
-				case 2: return "EC1000: ERROR Broadcast is stuck. RestartAllThreads. ***********"; 
-				case 3: return "EC1000: Broadcaster has recovered.";
-				case 4: return "EC1000: Internal Software Error: "; 
-				case 5: return "EC1000: FPGA SendData() Timeout while trying to find a free buffer."; 
-				case 6: return "EC1000: ERROR Job Sequence cmd failed. did not find job: "; 
-				case 7: return "EC1000: ERROR: can not find .psl file referenced by UsingFile: "; 
-				case 8: return "EC1000: FPGA SendData() Error: "; 
-				case 9: return "EC1000: FlushDone.";
+				case ServerErrorCodes.Success: return "Success.\n"; 
+				case ServerErrorCodes.Error_OutOfMemory: return "EC1000: ERROR OutOfMemory, too many jobs queued in the LoopJobEngine. Last Job ignored."; 
+				case ServerErrorCodes.Error_BroadcastHunged: return "EC1000: ERROR Broadcast is stuck. RestartAllThreads. ***********"; 
+				case ServerErrorCodes.Warning_BroadcastRecovered: return "EC1000: Broadcaster has recovered.";
+				case ServerErrorCodes.Error_ExceptionError: return "EC1000: Internal Software Error: "; 
+				case ServerErrorCodes.Error_SendDataTimeout: return "EC1000: FPGA SendData() Timeout while trying to find a free buffer."; 
+				case ServerErrorCodes.Error_JobSeqNotFound: return "EC1000: ERROR Job Sequence cmd failed. did not find job: "; 
+				case ServerErrorCodes.Error_JobUsingNotFound: return "EC1000: ERROR: can not find .psl file referenced by UsingFile: "; 
+				case ServerErrorCodes.Error_SendDataFailed: return "EC1000: FPGA SendData() Error: "; 
+				case ServerErrorCodes.Error_FlushDone: return "EC1000: FlushDone.";
 				default:return "ERROR: "+value.ToString();
 			}
 		}
