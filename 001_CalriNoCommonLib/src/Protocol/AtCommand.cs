@@ -845,83 +845,83 @@ namespace CalriNo.CommonLib.Protocol
 			// and anything outside 0..30 is Unknown.
 			switch (piOpcodeValue)
 			{
-				case 0:
+				case (int)WinLaseOpcodes.JumpAbs:
 					//Jump To
 					return LECOpcodes.JumpAbs;
-				case 1:
+				case (int)WinLaseOpcodes.LaserOn:
 					//Laser on/off
 					return LECOpcodes.LaserOn;
-				case 2:
+				case (int)WinLaseOpcodes.LongDelay:
 					return LECOpcodes.LongDelay;
-				case 3:
+				case (int)WinLaseOpcodes.MarkAbs:
 					//mark to 
 					return LECOpcodes.MarkAbs;
-				case 4:
+				case (int)WinLaseOpcodes.PolaAbs:
 					//mark to polline A
 					return LECOpcodes.MarkAbs;
-				case 5:
+				case (int)WinLaseOpcodes.PolbAbs:
 					//mark to polline B
 					return LECOpcodes.MarkAbs;
-				case 6:
+				case (int)WinLaseOpcodes.PolcAbs:
 					//mark to polline C
 					return LECOpcodes.MarkAbs;
-				case 7:
+				case (int)WinLaseOpcodes.SetPen:
 					return LECOpcodes.SetPen;
-				case 8:
+				case (int)WinLaseOpcodes.EndList:
 					return LECOpcodes.Skip;
-				case 9:
+				case (int)WinLaseOpcodes.PlaceholdLaserOn:
 					return LECOpcodes.Skip;
-				case 10:
+				case (int)WinLaseOpcodes.SetSpeed:
 					//Mark speed
 					return LECOpcodes.SetMarkSpeed;
-				case 11:
+				case (int)WinLaseOpcodes.WriteAnalog:
 					return LECOpcodes.WriteAnalog;
-				case 12:
+				case (int)WinLaseOpcodes.WriteDigital:
 					//Write Digital value
 					return LECOpcodes.WriteDigital;
-				case 13:
+				case (int)WinLaseOpcodes.BeginCharacter:
 					return LECOpcodes.Skip;
-				case 14:
+				case (int)WinLaseOpcodes.EndCharacter:
 					return LECOpcodes.Skip;
-				case 15:
+				case (int)WinLaseOpcodes.TextRadius:
 					return LECOpcodes.Skip;
-				case 16:
+				case (int)WinLaseOpcodes.TextAscent:
 					return LECOpcodes.Skip;
-				case 17:
+				case (int)WinLaseOpcodes.TextDescent:
 					return LECOpcodes.Skip;
-				case 18:
+				case (int)WinLaseOpcodes.BeginPixels:
 					//Start dot pixels
 					return LECOpcodes.BeginPixels;
-				case 19:
+				case (int)WinLaseOpcodes.EndPixels:
 					//End dot pixels
 					return LECOpcodes.EndPixels;
-				case 20:
+				case (int)WinLaseOpcodes.LaserSignalOn:
 					//Laser On
 					return LECOpcodes.LaserSignalOn;
-				case 21:
+				case (int)WinLaseOpcodes.LaserSignalOff:
 					//Laser Off
 					return LECOpcodes.LaserSignalOff;
-				case 22:
+				case (int)WinLaseOpcodes.JumpFire:
 					//Jump and fire joint
 					return LECOpcodes.JumpAbs;
-				case 23:
+				case (int)WinLaseOpcodes.BeginCircle:
 					return LECOpcodes.Skip;
-				case 24:
+				case (int)WinLaseOpcodes.EndCircle:
 					return LECOpcodes.Skip;
-				case 25:
+				case (int)WinLaseOpcodes.BeginText:
 					return LECOpcodes.Skip;
-				case 26:
+				case (int)WinLaseOpcodes.EndText:
 					return LECOpcodes.Skip;
-				case 27:
+				case (int)WinLaseOpcodes.JumpCircleStart:
 					//Jump Circle Start
 					return LECOpcodes.JumpCircleStart;
-				case 28:
+				case (int)WinLaseOpcodes.JumpCircleEnd:
 					//Jump Circle End
 					return LECOpcodes.JumpCircleEnd;
-				case 29:
+				case (int)WinLaseOpcodes.StepMotor:
 					//Stepper motor
 					return LECOpcodes.StepMotor;
-				case 30:
+				case (int)WinLaseOpcodes.WaitForIO:
 					//Wait for IO
 					return LECOpcodes.WaitForIO;
 				default:
