@@ -279,7 +279,7 @@ namespace CalriNo.CommonLib.General
 
                     if( m_bLogConsole )
                     {
-                        if (hConsole == (IntPtr)0)
+                        if (hConsole == IntPtr.Zero)
                             hConsole = GetStdHandle(STD_OUTPUT_HANDLE);
                         //If redirecting output to a file (e.g. std.log), don't change text color
                         if (piLevel < 0 && (FILE_TYPE_CHAR == GetFileType(hConsole)))

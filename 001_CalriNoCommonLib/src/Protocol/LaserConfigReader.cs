@@ -791,7 +791,7 @@ namespace CalriNo.CommonLib.Protocol
 	/// <param name="pxmlRead">XML Text Reader</param>
 	public void FromXML(XmlTextReader pxmlRead)
 	{
-	    Logging.Instance.Log(4, "LaserConfigReader.FromXML()");
+	    Logging.Instance.Log(Logging.LogLevel.Debug, "LaserConfigReader.FromXML()");
 
 	    // The lists are emptied before parsing, so Entry, InitString and DeinitString elements
 	    // replace earlier contents rather than adding to them. If the input has no Entry elements
