@@ -55,9 +55,9 @@ namespace CalriNo.CommonLib.Protocol
 			// it is always read as a correction table.
 			if (File.Exists(strCorBinFilename))
 			{
-				CorrTableReader CorrTableData = new CorrTableReader();
-				CorrTableData.FromBINFile(strCorBinFilename);
-				return CorrTableData;
+				CorrTableReader oCorrTable = new CorrTableReader();
+				oCorrTable.FromBINFile(strCorBinFilename);
+				return oCorrTable;
 			}
 			else
 			{
@@ -106,44 +106,44 @@ namespace CalriNo.CommonLib.Protocol
 						// Find single match configuration type
 						if (pxmlRead.Name == "Data")
 						{
-							String	strVersion;
+							String	strType;
 
-							// Cache the version number
-							strVersion = pxmlRead.GetAttribute("type");
-							if (strVersion != null && strVersion.Length > 0)
+							// Read the type name
+							strType = pxmlRead.GetAttribute("type");
+							if (strType != null && strType.Length > 0)
 							{
-								if (strVersion.CompareTo(new AdminConfigData().Type) == 0)
+								if (strType.CompareTo(new AdminConfigData().Type) == 0)
 								{
 									return new AdminConfigData();
 								}
 								
-								if (strVersion.CompareTo(new ControlConfigReader().Type) == 0)
+								if (strType.CompareTo(new ControlConfigReader().Type) == 0)
 								{
 									return new ControlConfigReader();
 
 								}
 								
-								if (strVersion.CompareTo(new LaserConfigReader().Type) == 0)
+								if (strType.CompareTo(new LaserConfigReader().Type) == 0)
 								{
 									return new LaserConfigReader();
 								}
 								
-								if (strVersion.CompareTo(new LensConfigReader().Type) == 0)
+								if (strType.CompareTo(new LensConfigReader().Type) == 0)
 								{
 									return new LensConfigReader();
 								}
 
-								if (strVersion.CompareTo(new CorrTableReader().Type) == 0)
+								if (strType.CompareTo(new CorrTableReader().Type) == 0)
 								{
 									return new CorrTableReader();
 								}
 
-								if (strVersion.CompareTo(new UserConfigReader().Type) == 0)
+								if (strType.CompareTo(new UserConfigReader().Type) == 0)
 								{
 									return new UserConfigReader();
 								}
 								
-								if (strVersion.CompareTo(new PerformanceMatrixData().Type) == 0)
+								if (strType.CompareTo(new PerformanceMatrixData().Type) == 0)
 								{
 									return new PerformanceMatrixData();
 								}
