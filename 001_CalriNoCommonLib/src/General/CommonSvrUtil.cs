@@ -100,9 +100,9 @@ namespace CalriNo.CommonLib.General
                     RegistryKey objKey = Registry.LocalMachine.OpenSubKey(strKey);
                     if (objKey != null)
                     {
-                        object obj = objKey.GetValue("InstallFolder");
-                        if (obj != null)
-                            m_strFlashPath = obj.ToString();
+                        object objFolder = objKey.GetValue("InstallFolder");
+                        if (objFolder != null)
+                            m_strFlashPath = objFolder.ToString();
                         objKey.Close();
                     }
                 }

@@ -370,14 +370,14 @@ namespace CalriNo.CommonLib.General
                             // Example: 20 bytes from start 0 give one full line of 16 and a last
                             // line of 4 bytes with the format "{0:x2} {1:x2} {2:x2} {3:x2}".
                             bytes = new object[(piStart + piLength) - i];
-                            string strlen = "{0:x2}";
+                            string strFormat = "{0:x2}";
                             bytes[0] = pbyteData[i];
                             for (int j = i + 1; j < (piStart + piLength); j++)
                             {
-                                strlen += " {" + (j - i).ToString() + ":x2}";
+                                strFormat += " {" + (j - i).ToString() + ":x2}";
                                 bytes[j - i] = pbyteData[j];
                             }
-                            bystr.Append(string.Format("                " + strlen +
+                            bystr.Append(string.Format("                " + strFormat +
                               ((m_oLog != null) ? m_oLog.NewLine : "\r\n"),
                               bytes));
                         }
