@@ -56,7 +56,7 @@ namespace CalriNo.CommonLib.Protocol
 			{
 				// The category flags are tested in a fixed order below, so a parameter that
 				// matches several of them takes the earliest branch.
-				bool bIsCorrectionTable =
+				bool bIsHexConfig =
 					(pusOpcode == LECOpcodes.SetLaserModeConfig ||
 					pusOpcode == LECOpcodes.SetAxisDACConfig ||
 					pusOpcode == LECOpcodes.SetServoConfig)
@@ -112,9 +112,9 @@ namespace CalriNo.CommonLib.Protocol
 					|| (pusOpcode == LECOpcodes.Delete && iCurrentParam == 0)
 					;
 
-				if (bIsCorrectionTable)
+				if (bIsHexConfig)
 				{
-					// Correction-table and configuration values are hexadecimal text, so "FFFF"
+					// Configuration words are hexadecimal text, so "FFFF"
 					// parses to -1 and anything above four hex digits throws an OverflowException.
 					short sValue = System.Convert.ToInt16(lstrTemp, 16);
 					Parameters.Add(sValue);
