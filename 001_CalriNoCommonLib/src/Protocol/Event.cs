@@ -98,20 +98,20 @@ namespace CalriNo.CommonLib.Protocol
 		{
 			// BitConverter uses machine byte order, so the bytes match the EventData(Byte[])
 			// constructor only on a machine with the same endianness.
-			Byte [] iPayloadHigh = BitConverter.GetBytes(PayloadHigh);
-			Byte [] iPayloadLow = BitConverter.GetBytes(PayloadLow);
+			Byte [] abytePayloadHigh = BitConverter.GetBytes(PayloadHigh);
+			Byte [] abytePayloadLow = BitConverter.GetBytes(PayloadLow);
 
 			// Copy to array
 			byte[]		bBuffer;
 			// Always 8 bytes, two 4-byte values, which matches ToBytesSize.
-			bBuffer = new byte[iPayloadHigh.Length + iPayloadLow.Length];
+			bBuffer = new byte[abytePayloadHigh.Length + abytePayloadLow.Length];
 
 			int bufferindex = 0;
-			System.Array.Copy(iPayloadHigh, 0, bBuffer, bufferindex, iPayloadHigh.Length);
-            bufferindex += iPayloadHigh.Length;
+			System.Array.Copy(abytePayloadHigh, 0, bBuffer, bufferindex, abytePayloadHigh.Length);
+            bufferindex += abytePayloadHigh.Length;
 
-			System.Array.Copy(iPayloadLow, 0, bBuffer, bufferindex, iPayloadLow.Length);
-			bufferindex += iPayloadLow.Length;
+			System.Array.Copy(abytePayloadLow, 0, bBuffer, bufferindex, abytePayloadLow.Length);
+			bufferindex += abytePayloadLow.Length;
 
 			return bBuffer;
 		}

@@ -41,9 +41,9 @@ namespace CalriNo.CommonLib.Protocol
 	/// <summary>
 	/// The default of 2 fits the two-bit field read from LaserModeConfig bits 10-11.
 	/// </summary>
-	private ushort m_bLaserOn2Cfg = 2;
+	private ushort m_usLaserOn2Cfg = 2;
 	// powermode/port not 2nd generation
-	private ushort m_bLaserPowerMode = 0;
+	private ushort m_usLaserPowerMode = 0;
 	private ushort m_uiLaserPowerPort = 0;
 	private bool m_bLaserMOD1High = true;
 	private bool m_bLaserMOD2High = true;
@@ -287,8 +287,8 @@ namespace CalriNo.CommonLib.Protocol
 	/// </summary>
 	public ushort LaserOn2Cfg
 	{
-	    get { return m_bLaserOn2Cfg; }
-	    set { m_bLaserOn2Cfg = value; }
+	    get { return m_usLaserOn2Cfg; }
+	    set { m_usLaserOn2Cfg = value; }
 	}
 
 	/// <summary>
@@ -297,8 +297,8 @@ namespace CalriNo.CommonLib.Protocol
 	/// </summary>
 	public ushort LaserPowerMode
 	{
-	    get { return m_bLaserPowerMode; }
-	    set { m_bLaserPowerMode = value; }
+	    get { return m_usLaserPowerMode; }
+	    set { m_usLaserPowerMode = value; }
 	}
 
 	/// <summary>
