@@ -251,7 +251,7 @@ namespace CalriNo.LECSession
 
             if (MOTFWaitForTrigger != 0)
             {
-                command = new AtCommand(LECOpcodes.Op_Wait_For_Trigger, (short)0, (int)MOTFWaitForTrigger);
+                command = new AtCommand(LECOpcodes.Op_Wait_For_Trigger, (short)0, MOTFWaitForTrigger);
                 lstData.Add(command);
             }
 
@@ -364,7 +364,7 @@ namespace CalriNo.LECSession
                         // The table step per update follows from the frequency and the mark step
                         // period. Example: frequency 1000 and MarkStepPeriod 10 give 256 / (250 /
                         // 10) = 10.24, which rounds to 10.
-                        double stepSize = (double)256 / ((frequency / 4) / poSession.oMarkJumpParams.MarkStepPeriod);
+                        double stepSize = 256 / ((frequency / 4) / poSession.oMarkJumpParams.MarkStepPeriod);
                         Int16 stepSizeInt = Convert.ToInt16(stepSize);
                         // Steps below 1 are raised to 1, so the table index always advances.
                         if (stepSize < 1)
@@ -433,7 +433,7 @@ namespace CalriNo.LECSession
                 {
                     if (oValues != null && String.Compare(xmlRead.Name, "set", true) == 0)
                     {
-                        for (int i = 0; i < (int)oValues.Length; i++)
+                        for (int i = 0; i < oValues.Length; i++)
                         {
                             poSession.uiPixelMap[i] = Convert.ToUInt32(oValues[i]);
                         }
@@ -667,8 +667,8 @@ namespace CalriNo.LECSession
                             }
                         }
 
-                        lstParameters[(int)7] = (short)(newRecordCount & 0xFFFF);
-                        lstParameters[(int)8] = (short)((newRecordCount & 0xFFFF0000)>>16);
+                        lstParameters[7] = (short)(newRecordCount & 0xFFFF);
+                        lstParameters[8] = (short)((newRecordCount & 0xFFFF0000)>>16);
 
                         break;
                     }
@@ -1306,7 +1306,7 @@ namespace CalriNo.LECSession
                             // Loop data starts with a Goto_Loop command carrying the loops
                             // attribute. Its target words are appended after parsing.
                             string[] Params = null;
-                            XmlHelper.getElementParams(ref Params, "1.0 loopJOBdata,1,false", (uint)3);
+                            XmlHelper.getElementParams(ref Params, "1.0 loopJOBdata,1,false", 3);
                             if (xmlRead.GetAttribute("loops") != null)
                             {
                                 Params[1] = xmlRead.GetAttribute("loops");
@@ -1613,7 +1613,7 @@ namespace CalriNo.LECSession
                             string[] pstrSegmentParams = null;
                             // Segment defaults are the running count as id, one iteration and
                             // deferred false. Attributes override each of them.
-                            XmlHelper.getElementParams(ref pstrSegmentParams, iSegmentCount.ToString() + ",1,false", (uint)3);
+                            XmlHelper.getElementParams(ref pstrSegmentParams, iSegmentCount.ToString() + ",1,false", 3);
                             if (xmlRead.GetAttribute("id") != null)
                             {
                                 pstrSegmentParams[0] = xmlRead.GetAttribute("id");
@@ -1638,7 +1638,7 @@ namespace CalriNo.LECSession
                             iSegmentCount = iSegmentCount + 1;
 
                             string[] pstrSequenceParams = null;
-                            XmlHelper.getElementParams(ref pstrSequenceParams, "0", (uint)1);
+                            XmlHelper.getElementParams(ref pstrSequenceParams, "0", 1);
                             if (xmlRead.GetAttribute("iterations") != null)
                             {
                                 pstrSequenceParams[0] = xmlRead.GetAttribute("iterations");

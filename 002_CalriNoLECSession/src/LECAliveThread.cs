@@ -272,7 +272,7 @@ namespace CalriNo.LECSession
 				// Check the last time we received a good packet. If we exceed the retry time
 				// The connection is considered unreachable. Abort this thread...
 				// 
-				long timeTick = (long)DateTime.Now.Ticks/10000000;
+				long timeTick = DateTime.Now.Ticks/10000000;
 				// With RetryTime 10 and a last reply at second 1000, the link is declared lost
 				// once the clock reaches 1010.
 				long timeDiff = timeTick - LastTimeTick;

@@ -1924,7 +1924,7 @@ namespace CalriNo.LECSession
 
                     /*Job structure
 					* Determine storage directory */
-                    uint uiReturn = (uint)MoveFile(strLocalPath, strFile,
+                    uint uiReturn = MoveFile(strLocalPath, strFile,
                         targetLocation, false, pbOverwrite);
 
                     // Clean up local file
@@ -1952,7 +1952,7 @@ namespace CalriNo.LECSession
         {
             try
             {
-                return (uint)(MoveFile(fileToMove, storagePath, targetLocation, downloadFile, overWrite));
+                return MoveFile(fileToMove, storagePath, targetLocation, downloadFile, overWrite);
             }
             catch (Exception poException)
             {
@@ -2684,7 +2684,7 @@ namespace CalriNo.LECSession
                                     int iPosition = 0;
 
                                     // Set the OpCode value in the first two bytes.
-                                    abytePosition = System.BitConverter.GetBytes((ushort)u_OpCode);
+                                    abytePosition = System.BitConverter.GetBytes(u_OpCode);
                                     Array.Copy(abytePosition, 0, byteData, 0, abytePosition.Length);
 
                                     // Set the Position value in the third and fourth bytes.
@@ -4019,7 +4019,7 @@ namespace CalriNo.LECSession
                 if (opCode == LECOpcodes.Interlocks)
                 {
                     // Check for abort messages.
-                    int iCode = (int)((puiPayloadHigh >> (int)16) & 0x0000FFFF);
+                    int iCode = (int)((puiPayloadHigh >> 16) & 0x0000FFFF);
 
                     if ((iCode >= (int)DeviceEvents.FirstUserEvent) &&
                         (iCode <= (int)DeviceEvents.LastUserEvent))
