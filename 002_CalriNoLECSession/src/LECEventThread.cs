@@ -411,49 +411,49 @@ namespace CalriNo.LECSession
 
 				// Each register is 4 bytes; byte offset 120 is register 30.
 				int regNum = i == 0 ? 0 : i / 4;
-				switch (regNum)
+				switch ((MecFPGARegister)regNum)
 				{
-					case 18: // Servo Status
+					case MecFPGARegister.MecReg_CURRENTSERVO: // Servo Status
 						regName = "ServoStatus";
 						bInt32 = true;
 						break;
-					case 19: // X DAC 
+					case MecFPGARegister.MecReg_CURRENTDACX: // X DAC 
 						regName = "XDAC";
 						bInt16 = true;
 						break;
-					case 20: // Y DAC
+					case MecFPGARegister.MecReg_CURRENTDACY: // Y DAC
 						regName = "YDAC";
 						bInt16 = true;
 						break;
-					case 21: // Z DAC
+					case MecFPGARegister.MecReg_CURRENTDACZ: // Z DAC
 						regName = "ZDAC";
 						bInt16 = true;
 						break;
-					case 22: // A1
+					case MecFPGARegister.MecReg_CURRENTT1DAC: // A1
 						regName = "A1DAC";
 						bUInt16 = true;
 						break;
-					case 23: // A2
+					case MecFPGARegister.MecReg_CURRENTT2DAC: // A2
 						regName = "A2DAC";
 						bUInt16 = true;
 						break;
-					case 25: // XY2 Chan 1
+					case MecFPGARegister.MecReg_CURRENTXY2CHAN1: // XY2 Chan 1
 						regName = "XY2Chan1";
 						bInt16 = true;
 						break;
-					case 26: // XY2 Chan 2
+					case MecFPGARegister.MecReg_CURRENTXY2CHAN2: // XY2 Chan 2
 						regName = "XY2Chan2";
 						bInt16 = true;
 						break;
-					case 27: // XY2 Chan 3
+					case MecFPGARegister.MecReg_CURRENTXY2CHAN3: // XY2 Chan 3
 						regName = "XY2Chan3";
 						bInt16 = true;
 						break;
-					case 28: // XY2 Status
+					case MecFPGARegister.MecReg_CURRENTXY2STAT: // XY2 Status
 						regName = "XY2Status";
 						bInt32 = true;
 						break;
-					case 29: // Laser Timing
+					case MecFPGARegister.MecReg_CURRENTLSRCTRL: // Laser Timing
 						regName = "LaserTiming";
 						// Only the upper half of the Laser Timing word is reported; with bytes 00
 						// 00 10 00 it gives 16.
@@ -461,15 +461,15 @@ namespace CalriNo.LECSession
 						xmlWriter.WriteWhitespace("\r\n\t");
 						xmlWriter.WriteElementString(regName, laserTiming.ToString());
 						continue;
-					case 30: // Laser Power
+					case MecFPGARegister.MecReg_CURRENTLSRPOWER: // Laser Power
 						regName = "LaserPower";
 						bUInt16 = true;
 						break;
-					case 32: // MO TF Position
+					case MecFPGARegister.MecReg_CURRENTMOTF: // MO TF Position
 						regName = "MOTFPosition";
 						bBool = true;
 						break;
-					case 33: // DIO and Control
+					case MecFPGARegister.MecReg_CURRENTDIO: // DIO and Control
 						uint diData = System.BitConverter.ToUInt32(regData, i);
 						xmlWriter.WriteWhitespace("\r\n\t");
 						xmlWriter.WriteElementString("DIO", "0x" + diData.ToString("X"));
@@ -493,19 +493,19 @@ namespace CalriNo.LECSession
 						xmlWriter.WriteWhitespace("\r\n\t");
 						xmlWriter.WriteElementString("DIO.Interlock", "0x" + tmpByte.ToString("X"));
 						continue;
-					case 38: // X vector command
+					case MecFPGARegister.MecReg_CURRENTVECTX: // X vector command
 						regName = "XVectCmd";
 						bInt16 = true;
 						break;
-					case 39: // Y vector command
+					case MecFPGARegister.MecReg_CURRENTVECTY: // Y vector command
 						regName = "YVectCmd";
 						bInt16 = true;
 						break;
-					case 40: // Z vector command
+					case MecFPGARegister.MecReg_CURRENTVECTZ: // Z vector command
 						regName = "ZVectCmd";
 						bInt16 = true;
 						break;
-					case 41:			// AUXIO
+					case MecFPGARegister.MecReg_AUXSPIANAIN:			// AUXIO
 						uint auxIoAnalog = System.BitConverter.ToUInt32(regData, i);
 						// The word is split into two 16-bit halves, low half first.
 						tmpByte = auxIoAnalog & 0x0000FFFF;
@@ -515,7 +515,7 @@ namespace CalriNo.LECSession
 						xmlWriter.WriteWhitespace("\r\n\t");
 						xmlWriter.WriteElementString("AuxIO_Ana2", "0x" + tmpByte.ToString("X"));
 						continue;
-					case 42:			// AUXIO
+					case MecFPGARegister.MecReg_AUXSPIDIGIO:			// AUXIO
 						uint auxIoDigital = System.BitConverter.ToUInt32(regData, i);
 						tmpByte = auxIoDigital & 0x0000FFFF;
 						xmlWriter.WriteWhitespace("\r\n\t");
@@ -524,7 +524,7 @@ namespace CalriNo.LECSession
 						xmlWriter.WriteWhitespace("\r\n\t");
 						xmlWriter.WriteElementString("AuxIO_DOut", "0x" + tmpByte.ToString("X"));
 						continue;
-					case 1:
+					case MecFPGARegister.MecReg_CONFIG:
 						uint fpgaConfig = System.BitConverter.ToUInt32(regData, i);
 						tmpByte = fpgaConfig & 0x0000FFFF;
 						xmlWriter.WriteWhitespace("\r\n\t");
@@ -533,7 +533,7 @@ namespace CalriNo.LECSession
 						xmlWriter.WriteWhitespace("\r\n\t");
 						xmlWriter.WriteElementString("AuxIO_ID", "0x" + tmpByte.ToString("X"));
 						continue;
-					case 15: // MOTF Frequency
+					case MecFPGARegister.MecReg_MOTFFREQUENCY: // MOTF Frequency
 						regName = "MOTFFrequency";
 						bUInt16 = true;
 						break;
