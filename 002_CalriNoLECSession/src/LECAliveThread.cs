@@ -239,9 +239,9 @@ namespace CalriNo.LECSession
 				{		
 					transmitData.Address = IPAddress.Parse("127.0.0.1");
 					transmitData.RequestAddress = IPAddress.Parse("127.0.0.1");
-					// Opcode 3 is the alive request; the loopback addresses are fixed values sent
-					// in the packet header.
-					transmitData.Opcode = 0x00000003;
+					// The alive request goes out as ActionData, like the priority messages; the
+					// loopback addresses are fixed values sent in the packet header.
+					transmitData.Opcode = (uint)AtDataOpCodes.ActionData;
 					transmitData.DataSize = (uint)aliveData_Out.Length; // size ot the data
 					transmitData.Data = aliveData_Out;
 						

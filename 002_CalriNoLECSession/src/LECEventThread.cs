@@ -259,7 +259,7 @@ namespace CalriNo.LECSession
 					if((ed.PayloadHigh & 0x0000ffff) < 5 )	// Types below 5 carry data
 					{
 						m_strRegData = "";
-						if((ed.PayloadHigh & 0x0000ffff) == 0x0004 )
+						if((ed.PayloadHigh & 0x0000ffff) == (uint)DataEventCodes.ScriptGeneratedMessage )
 						{	// Character data
 							// PayloadHigh identifies the events
 							// PayloadLow is the string length
@@ -309,7 +309,7 @@ namespace CalriNo.LECSession
 
 							m_strRegData = unescapedString;
 						}
-						else if((ed.PayloadHigh & 0x0000ffff) == 0x0003 )
+						else if((ed.PayloadHigh & 0x0000ffff) == (uint)DataEventCodes.RegisterData )
 						{	// Hardware register data
 							// PayloadHigh identifies the event
 							// PayloadLow is the number of registers
@@ -612,7 +612,7 @@ namespace CalriNo.LECSession
 		{
 			// Type 1 lies in the data range, so errors arrive through DataNotify with the code as
 			// PayloadLow and the message as text.
-			uint eventType = 0x0001;	// This is for an error
+			uint eventType = (uint)DataEventCodes.ClientErrors;	// This is for an error
 
 			eventDataNotify(eventType, errCode, errMsg);
 		}

@@ -1242,7 +1242,7 @@ namespace CalriNo.LECSession
         /// </summary>
         private uint internalCopyJobData(int iTargetLocation, string strLocalFile, uint puiTimeout)
         {
-            Logging.Instance.Log(4, "LECSession.copyJobData () called.\n");
+            Logging.Instance.Log(Logging.LogLevel.Debug, "LECSession.copyJobData () called.\n");
             try
             {
                 if (WaitForAbort)
@@ -2421,7 +2421,7 @@ namespace CalriNo.LECSession
         private uint internalRequestFixedData(int piDataType, string pstrStorageName, 
             out string pstrData, uint puiTimeout)
         {
-            Logging.Instance.Log(4, "LECSession.internalRequestFixedData() called.\n");
+            Logging.Instance.Log(Logging.LogLevel.Debug, "LECSession.internalRequestFixedData() called.\n");
 
             pstrData = "";
             try
@@ -3780,7 +3780,7 @@ namespace CalriNo.LECSession
                     return Error_PathNotFound;
             }
 
-            Logging.Instance.Log(4, "LECSession.internalRequestFixedData() attempting FTP connect.\n");
+            Logging.Instance.Log(Logging.LogLevel.Debug, "LECSession.internalRequestFixedData() attempting FTP connect.\n");
             FtpConnection client = new FtpConnection();
             // Set the local IP address each time a new connection is created,
             //  rather than leaving it unassigned (using default gateway interface),

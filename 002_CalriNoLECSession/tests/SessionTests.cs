@@ -221,7 +221,7 @@ namespace CalriNo.LECSession.Tests
 			using (TcpClient oEventChannel = aoBoard[2].AcceptTcpClient())
 			{
 				TransmitPacket oPacket = new TransmitPacket();
-				oPacket.Opcode = 8;
+				oPacket.Opcode = EventReader.Opcode;
 				oPacket.Data = new byte[] { 0x42, 0, 0, 0, 0, 0, 0, 0 };
 				oPacket.DataSize = (uint)oPacket.Data.Length;
 				byte[] abytePacket = oPacket.ToBytes();
