@@ -292,8 +292,8 @@ namespace CalriNo.LECSession
                     // construction.
                     HeartbeatPeriod = Convert.ToInt32(tmp);
                 }
-                // Accepted range is 1 to 65535 seconds, since ev_EXTERNAL_START is 0xFFFF.
-                if (HeartbeatPeriod < 1 || HeartbeatPeriod > ev_EXTERNAL_START)
+                // Accepted range is 1 to 65535 seconds.
+                if (HeartbeatPeriod < 1 || HeartbeatPeriod > 65535)
                 {
                     HeartbeatPeriod = 60;
                 }
