@@ -955,10 +955,9 @@ namespace CalriNo.LECSession
             // Convert speed from bits/sec to bits/us
             CalculateOptimizedIntegerValuesForSpeed(speed / 1000000f, out step_period, out step_size, out error);
 
-            string[] _lstParams = new string[2];
-            _lstParams[0] = step_period.ToString();
-            _lstParams[1] = (step_size).ToString();
-            lstParams = _lstParams;
+            lstParams = new string[2];
+            lstParams[0] = step_period.ToString();
+            lstParams[1] = step_size.ToString();
         }
 
         /// <summary>

@@ -297,7 +297,6 @@ namespace CalriNo.LECSession
 							
 							// skip to next data chunk
 							i += (int)ed.PayloadLow;
-							string unescapedString;
 
 							// The upper 16 bits of PayloadHigh move into PayloadLow and the type
 							// stays in PayloadHigh, so listeners get type and value apart.
@@ -305,9 +304,7 @@ namespace CalriNo.LECSession
 							ed.PayloadHigh = ed.PayloadHigh & 0x0000ffff;
 	
 							System.Text.ASCIIEncoding ae = new System.Text.ASCIIEncoding();
-							unescapedString = ae.GetString(chArray);
-
-							m_strRegData = unescapedString;
+							m_strRegData = ae.GetString(chArray);
 						}
 						else if((ed.PayloadHigh & 0x0000ffff) == (uint)DataEventCodes.RegisterData )
 						{	// Hardware register data

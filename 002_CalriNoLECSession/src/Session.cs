@@ -1252,9 +1252,7 @@ namespace CalriNo.LECSession
 
                 // Call MoveFile( ) which will handle locking and FTP
 
-                uint uiReturn = MoveFile(strLocalFile, fileTitle, iTargetLocation, false, true);
-
-                return (uiReturn);
+                return MoveFile(strLocalFile, fileTitle, iTargetLocation, false, true);
             }
             catch (Exception poException)
             {
