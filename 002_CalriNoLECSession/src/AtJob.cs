@@ -1437,7 +1437,6 @@ namespace CalriNo.LECSession
                                     {
                                         pstrParams = new string[2];
                                         pstrParams[0] = stepTime.ToString();
-                                        pstrParams[1] = (fSpeed / 1000000f * stepTime).ToString();
                                         pstrParams[1] = ((long)(fSpeed / 1000000f * stepTime)).ToString();
                                     }
                                     else
