@@ -143,27 +143,27 @@ namespace CalriNo.LECSession
 
 			ArrayList lstData = new ArrayList();
 
-			byte[] temp;
+			byte[] abyteCommand;
 			foreach(AtCommand command in plstCommands)
 			{
-				temp = command.ToBytes();
+				abyteCommand = command.ToBytes();
 
-				bufferLength += temp.Length;
+				bufferLength += abyteCommand.Length;
 
-				lstData.Add(temp);
+				lstData.Add(abyteCommand);
 			}
 
-			byte[] pbuffer = new byte[bufferLength];
+			byte[] abyteBuffer = new byte[bufferLength];
 
 			int index = 0;
 
-			foreach(byte[] ins in lstData)
+			foreach(byte[] abyteData in lstData)
 			{
-				Array.Copy(ins, 0, pbuffer, index, ins.Length);
-				index += ins.Length;
+				Array.Copy(abyteData, 0, abyteBuffer, index, abyteData.Length);
+				index += abyteData.Length;
 			}
 
-			return pbuffer;
+			return abyteBuffer;
         }
 
         public ArrayList ToCommands()
@@ -344,7 +344,7 @@ namespace CalriNo.LECSession
             // cover the first quarter wave only.
             const double constAngularFreqPerTable = 2 * Math.PI / 1024;
 
-            short[] mParametersArray = new short[256 + 1];
+            short[] parameters = new short[256 + 1];
             uint uiMaxParams = 2;
             string[] pstrElementParams = null;
 
@@ -371,14 +371,14 @@ namespace CalriNo.LECSession
                         {
                             stepSizeInt = 1;
                         }
-                        mParametersArray[0] = stepSizeInt;
+                        parameters[0] = stepSizeInt;
 
                         for (int x = 0; x < 256; x++)
                         {
                             // Amplitude is in bits after conversion. Example: amplitude 1000 gives
                             // entry 64 = round(sin(pi/8) * 1000) = 383.
                             Int16 val = Convert.ToInt16(Math.Sin(constAngularFreqPerTable * x) * amplitude);
-                            mParametersArray[1 + x] = val;
+                            parameters[1 + x] = val;
                         }
                         break;
                     }
@@ -395,7 +395,7 @@ namespace CalriNo.LECSession
             }
 
             // The command carries 257 words: the step size followed by 256 sine samples.
-            AtCommand command = new AtCommand(opCode, mParametersArray, 257);
+            AtCommand command = new AtCommand(opCode, parameters, 257);
             cObject.Add(command);
             return true;
         }
@@ -572,12 +572,12 @@ namespace CalriNo.LECSession
                     {
                         if (poSession.usRasterMode == 0 || poSession.usRasterMode == 1)
                         {
-                            string s = xmlRead.Value;
+                            string strPixels = xmlRead.Value;
                             // Zeros are appended to the pixel text so that the packing loop reads
                             // real values. Example: 6 pixels have a remainder of 2, so ",0,0" is
                             // appended and the count becomes 8.
-                            for (int z2 = 0; z2 < 4 - recordCount % 4; z2++) s += ",0";
-                            XmlHelper.getElementParams(ref strSegments, s, uiMaxInt);
+                            for (int iPad = 0; iPad < 4 - recordCount % 4; iPad++) strPixels += ",0";
+                            XmlHelper.getElementParams(ref strSegments, strPixels, uiMaxInt);
                             recordCount += 4 - recordCount % 4;
                         }
                     }
@@ -590,7 +590,7 @@ namespace CalriNo.LECSession
                     if ((strSegments != null) && (String.Compare(xmlRead.Name, "rasterline", true) == 0))
                     {
                         uint newRecordCount = 0;
-                        double os = stepSize;
+                        double offset = stepSize;
                         bool bLowData = false;
                         bool bSingle = false;
                         byte pixelA = 0;
@@ -636,13 +636,13 @@ namespace CalriNo.LECSession
                                     // starts advancing only from the third pixel onward.
                                     if (pixelIndex > 1)
                                     {
-                                        os += stepSize;
+                                        offset += stepSize;
                                     }
                                     // With Optimize set, zero-valued pixels emit nothing, although
                                     // their positions along the line are still advanced.
                                     if (0 != poSession.uiPixelMap[pixel] || false == bOptimize)
                                     {
-                                        lstParameters.Add((short)Math.Truncate( os ));
+                                        lstParameters.Add((short)Math.Truncate( offset ));
 
                                         switch (poSession.usRasterMode)
                                         {

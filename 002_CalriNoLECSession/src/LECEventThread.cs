@@ -272,14 +272,14 @@ namespace CalriNo.LECSession
 
 							// remove zeros inserted between each ascii
 							UTF8Encoding utf8 = new UTF8Encoding();
-							System.Collections.Generic.List<byte> lByteSize = new System.Collections.Generic.List<byte>();
+							System.Collections.Generic.List<byte> lstBytes = new System.Collections.Generic.List<byte>();
 							foreach( byte by in chArray )
 							{
 								if( by != 0 )
-									lByteSize.Add(by);
+									lstBytes.Add(by);
 							}
-							chArray = new byte[lByteSize.Count];
-							lByteSize.CopyTo(chArray);
+							chArray = new byte[lstBytes.Count];
+							lstBytes.CopyTo(chArray);
 							m_strRegData = utf8.GetString(chArray);
 							// skip to next data chunk
 							i += (int)ed.PayloadLow;

@@ -285,12 +285,12 @@ namespace CalriNo.LECSession
             {
                 // Get the TransmitPeriod value
                 const string keyvalue = "TransmitPeriod";
-                object tmp = myreg.GetValue(keyvalue);
-                if (tmp != null)
+                object oValue = myreg.GetValue(keyvalue);
+                if (oValue != null)
                 {
                     // Convert.ToInt32 throws on a non-numeric registry value, which would fail
                     // construction.
-                    HeartbeatPeriod = Convert.ToInt32(tmp);
+                    HeartbeatPeriod = Convert.ToInt32(oValue);
                 }
                 // Accepted range is 1 to 65535 seconds.
                 if (HeartbeatPeriod < 1 || HeartbeatPeriod > 65535)
@@ -301,12 +301,12 @@ namespace CalriNo.LECSession
 
                 // Get the Keepalive value
                 regkey = "Keepalive";
-                tmp = myreg.GetValue(regkey);
-                if (tmp != null)
+                oValue = myreg.GetValue(regkey);
+                if (oValue != null)
                 {
                     // The lower bound test below is always false for an unsigned value, so only
                     // values above 65535 fall back to 240.
-                    KeepAliveRetryTime = Convert.ToUInt32(tmp);
+                    KeepAliveRetryTime = Convert.ToUInt32(oValue);
                 }
                 if (KeepAliveRetryTime < 0 || KeepAliveRetryTime > 65535)
                 {
@@ -316,10 +316,10 @@ namespace CalriNo.LECSession
 
                 // Get the TransmitTimeout value
                 regkey = "TransmitTimeout";
-                tmp = myreg.GetValue(regkey);
-                if (tmp != null)
+                oValue = myreg.GetValue(regkey);
+                if (oValue != null)
                 {
-                    TransmitTimeout = Convert.ToUInt32(tmp);
+                    TransmitTimeout = Convert.ToUInt32(oValue);
                 }
                 // Accepted range is 5 to 65535 seconds; anything else becomes 240.
                 if (TransmitTimeout < 5 || TransmitTimeout > 65535)
@@ -330,12 +330,12 @@ namespace CalriNo.LECSession
 
                 // Get the LogXmlJobs value
                 regkey = "DebugLogJobs";
-                tmp = myreg.GetValue(regkey);
-                if (tmp != null)
+                oValue = myreg.GetValue(regkey);
+                if (oValue != null)
                 {
                     // Any nonzero registry value turns on XML job logging to a file beside the
                     // executable.
-                    bLogXmlJobs = (Convert.ToUInt32(tmp) == 0) ? false : true;
+                    bLogXmlJobs = (Convert.ToUInt32(oValue) == 0) ? false : true;
                 }
                 Logging.Instance.Log(0, "Do we log XML jobs to a file XmlJobs_date_time.log.\n flag = " + bLogXmlJobs + "\n");
                 // Blank line before new EC1000 Comm connection detected
@@ -1511,7 +1511,7 @@ namespace CalriNo.LECSession
         private uint getJobSegmentData(string pstrData, ref byte[] byteDataTotal, ref bool bNotSegment, ref bool bJob)
         {
             AtJob poData = new AtJob(this);
-            byte[] byteData = null, byteData1 = null;
+            byte[] byteData = null, byteDataBefore = null;
             int iPositionCount = -1;
             ushort uiOpCode = 0;
             bJob = false;
@@ -1551,11 +1551,11 @@ namespace CalriNo.LECSession
                 }
                 else
                 {
-                    byteData1 = byteDataTotal;
+                    byteDataBefore = byteDataTotal;
                     byteData = poData.ToBytes();
-                    byteDataTotal = new byte[byteData1.Length + byteData.Length];
-                    Buffer.BlockCopy(byteData1, 0, byteDataTotal, 0, byteData1.Length);
-                    Buffer.BlockCopy(byteData, 0, byteDataTotal, byteData1.Length, byteData.Length);
+                    byteDataTotal = new byte[byteDataBefore.Length + byteData.Length];
+                    Buffer.BlockCopy(byteDataBefore, 0, byteDataTotal, 0, byteDataBefore.Length);
+                    Buffer.BlockCopy(byteData, 0, byteDataTotal, byteDataBefore.Length, byteData.Length);
                     uiOpCode = byteData[1];
                     uiOpCode = (ushort)(byteData[0] + (uiOpCode << 8));
                 }
@@ -2857,8 +2857,8 @@ namespace CalriNo.LECSession
                         List<byte[]> chunkData = jobStreamingData[chunkId];
 
                         string strData = xtrRead.ReadElementContentAsString();
-                        byte[] abyteData2 = System.Convert.FromBase64String(strData);
-                        chunkData.Add(abyteData2);
+                        byte[] abyteChunk = System.Convert.FromBase64String(strData);
+                        chunkData.Add(abyteChunk);
                     }
                     else
                     {
@@ -3072,11 +3072,11 @@ namespace CalriNo.LECSession
                 return Error_DataUnknown;
             }
 
-            byte[] abyteBuff2 = oAbort.ToBytes();
+            byte[] abyteBuff = oAbort.ToBytes();
             if (oAbort.Reason == AbortReason.Internal)
                 WaitForAbort = true;
 
-            return (sendPriorityData(abyteBuff2, WaitForAbort, TransmitTimeout));
+            return (sendPriorityData(abyteBuff, WaitForAbort, TransmitTimeout));
         }
 
         public uint sendPriorityData(AtAbort poData)
@@ -3839,16 +3839,16 @@ namespace CalriNo.LECSession
                             {
                                 if (client.GetList())
                                 {
-                                    FileItem[] fullList1 = client.GetDirectoryListing();
-                                    if (fullList1 != null && fullList1.Length > 0)
+                                    FileItem[] rootList = client.GetDirectoryListing();
+                                    if (rootList != null && rootList.Length > 0)
                                     {
                                         // Was the directory found?
                                         bool bFound = false;
-                                        foreach (FileItem item1 in fullList1)
+                                        foreach (FileItem rootItem in rootList)
                                         {
-                                            if (item1.IsDirectory)
+                                            if (rootItem.IsDirectory)
                                             {
-                                                if (item1.FileTitle.CompareTo("USBFlash") == 0)
+                                                if (rootItem.FileTitle.CompareTo("USBFlash") == 0)
                                                 {
                                                     bFound = true;
                                                     break;
@@ -3974,11 +3974,11 @@ namespace CalriNo.LECSession
             else
             {
                 // Remove the correction map file
-                string cStripFilename = System.IO.Path.GetFileNameWithoutExtension(pstrRemote) + ".cor";
+                string strCorrectionFile = System.IO.Path.GetFileNameWithoutExtension(pstrRemote) + ".cor";
                 // A stale correction map with the same base name is removed before the upload;
                 // "job.xml" removes "job.cor".
-                if (client.FileExists(cStripFilename))
-                    client.Delete(cStripFilename);
+                if (client.FileExists(strCorrectionFile))
+                    client.Delete(strCorrectionFile);
 
                 // Remove the same file as the one being updated.  This may happen on a non-
                 //  sorted remote file system.
