@@ -614,10 +614,10 @@ namespace CalriNo.LECSession
 
                 // Runs the login on a worker thread so the timeout can be enforced; if the worker
                 // never started, the login runs on the calling thread instead.
-                InvokeState uiStatus = Invoke(new ThreadStart(InvokeLoginSession), arlArgs, oMREvent, puiTimeout);
-                if (uiStatus == InvokeState.Timeout)
+                InvokeState invokeState = Invoke(new ThreadStart(InvokeLoginSession), arlArgs, oMREvent, puiTimeout);
+                if (invokeState == InvokeState.Timeout)
                     return (Error_Timeout);
-                else if (uiStatus == InvokeState.InvokeFailed)
+                else if (invokeState == InvokeState.InvokeFailed)
                     return (internalLoginSession(localAddress, remoteAddress, remotePortNumber, pstrUsername, pstrPassword, puiTimeout));
 
                 // Holds the status the worker stored just before signalling the event.
@@ -1122,10 +1122,10 @@ namespace CalriNo.LECSession
 
                 // Same worker pattern as login; if the worker never starts, logout runs on the
                 // calling thread.
-                InvokeState uiStatus = Invoke(new ThreadStart(InvokeLogoutSession), arlArgs, oMREvent, puiTimeout);
-                if (uiStatus == InvokeState.Timeout)
+                InvokeState invokeState = Invoke(new ThreadStart(InvokeLogoutSession), arlArgs, oMREvent, puiTimeout);
+                if (invokeState == InvokeState.Timeout)
                     return (Error_Timeout);
-                else if (uiStatus == InvokeState.InvokeFailed)
+                else if (invokeState == InvokeState.InvokeFailed)
                     return (internalLogoutSession(puiTimeout));
 
                 return ((uint)arlArgs[arlArgs.Count - 1]);
@@ -1212,10 +1212,10 @@ namespace CalriNo.LECSession
             arlArgs.Add(pstrStorageName);
             arlArgs.Add(puiTimeout);
 
-            InvokeState uiStatus = Invoke(new ThreadStart(InvokeCopyJobData), arlArgs, oMREvent, puiTimeout);
-            if (uiStatus == InvokeState.Timeout)
+            InvokeState invokeState = Invoke(new ThreadStart(InvokeCopyJobData), arlArgs, oMREvent, puiTimeout);
+            if (invokeState == InvokeState.Timeout)
                 return (Error_Timeout);
-            else if (uiStatus == InvokeState.InvokeFailed)
+            else if (invokeState == InvokeState.InvokeFailed)
                 return (internalCopyJobData(iTargetLocation, pstrStorageName, puiTimeout));
 
             return ((uint)arlArgs[arlArgs.Count - 1]);
@@ -1381,10 +1381,10 @@ namespace CalriNo.LECSession
             arlArgs.Add(pbApplyTransforms);
             arlArgs.Add(puiTimeout);
 
-            InvokeState uiStatus = Invoke(new ThreadStart(InvokeSendFixedData), arlArgs, oMREvent, puiTimeout);
-            if (uiStatus == InvokeState.Timeout)
+            InvokeState invokeState = Invoke(new ThreadStart(InvokeSendFixedData), arlArgs, oMREvent, puiTimeout);
+            if (invokeState == InvokeState.Timeout)
                 return (Error_Timeout);
-            else if (uiStatus == InvokeState.InvokeFailed)
+            else if (invokeState == InvokeState.InvokeFailed)
                 return (internalSendFixedData(poData, pstrData, pstrStorageName, pbApplyTransforms, puiTimeout));
 
             return ((uint)arlArgs[arlArgs.Count - 1]);
@@ -1601,10 +1601,10 @@ namespace CalriNo.LECSession
                 arlArgs.Add(puiAccessType);
                 arlArgs.Add(puiTimeout);
 
-                InvokeState uiStatus = Invoke(new ThreadStart(InvokeSaveJobData), arlArgs, oMREvent, puiTimeout);
-                if (uiStatus == InvokeState.Timeout)
+                InvokeState invokeState = Invoke(new ThreadStart(InvokeSaveJobData), arlArgs, oMREvent, puiTimeout);
+                if (invokeState == InvokeState.Timeout)
                     return (Error_Timeout);
-                else if (uiStatus == InvokeState.InvokeFailed)
+                else if (invokeState == InvokeState.InvokeFailed)
                     return (internalSaveJobData(targetLocation, pstrStorageName, pstrJobData, puiAccessType, puiTimeout));
 
                 return ((uint)arlArgs[arlArgs.Count - 1]);
@@ -1803,10 +1803,10 @@ namespace CalriNo.LECSession
             arlArgs.Add(puiTimeout);
             arlArgs.Add(bJobExtension);
 
-            InvokeState uiStatus = Invoke(new ThreadStart(InvokeSendBinaryData), arlArgs, oMREvent, puiTimeout);
-            if (uiStatus == InvokeState.Timeout)
+            InvokeState invokeState = Invoke(new ThreadStart(InvokeSendBinaryData), arlArgs, oMREvent, puiTimeout);
+            if (invokeState == InvokeState.Timeout)
                 return (Error_Timeout);
-            else if (uiStatus == InvokeState.InvokeFailed)
+            else if (invokeState == InvokeState.InvokeFailed)
                 return (internalSendBinaryData(piDataType, fileDestination, pstrData, pstrStorageName, pbOverwrite, puiTimeout, bJobExtension));
 
             return ((uint)arlArgs[arlArgs.Count - 1]);
@@ -2377,13 +2377,13 @@ namespace CalriNo.LECSession
                 arlArgs.Add(pstrStorageName);
                 arlArgs.Add(puiTimeout);
 
-                InvokeState uiStatus = Invoke(new ThreadStart(InvokeRequestFixedData), arlArgs, oMREvent, puiTimeout);
-                if (uiStatus == InvokeState.Timeout)
+                InvokeState invokeState = Invoke(new ThreadStart(InvokeRequestFixedData), arlArgs, oMREvent, puiTimeout);
+                if (invokeState == InvokeState.Timeout)
                 {
                     pstrData = "";
                     return (Error_Timeout);
                 }
-                else if (uiStatus == InvokeState.InvokeFailed)
+                else if (invokeState == InvokeState.InvokeFailed)
                     return (internalRequestFixedData(piDataType, pstrStorageName, out pstrData, puiTimeout));
 
                 pstrData = (string)arlArgs[arlArgs.Count - 2];
@@ -2909,12 +2909,12 @@ namespace CalriNo.LECSession
             // The count brackets only the wait; the counter is not raised for the synchronous
             // fallback below.
             SendStreamRefCount = SendStreamRefCount + 1;
-            InvokeState uiStatus = Invoke(new ThreadStart(InvokeSendStreamData), arlArgs, oMREvent, puiTimeout);
+            InvokeState invokeState = Invoke(new ThreadStart(InvokeSendStreamData), arlArgs, oMREvent, puiTimeout);
             SendStreamRefCount = SendStreamRefCount - 1;
 
-            if (uiStatus == InvokeState.Timeout)
+            if (invokeState == InvokeState.Timeout)
                 return (Error_Timeout);
-            else if (uiStatus == InvokeState.InvokeFailed)
+            else if (invokeState == InvokeState.InvokeFailed)
                 return (internalSendStreamData(puiOpcode, pbyteData, puiTimeout));
 
             return ((uint)arlArgs[arlArgs.Count - 1]);
@@ -3413,10 +3413,10 @@ namespace CalriNo.LECSession
             arlArgs.Add(pbWaitForAbort);
             arlArgs.Add(puiTimeout);
 
-            InvokeState uiStatus = Invoke(new ThreadStart(InvokeSendPriorityData), arlArgs, oMREvent, puiTimeout);
-            if (uiStatus == InvokeState.Timeout)
+            InvokeState invokeState = Invoke(new ThreadStart(InvokeSendPriorityData), arlArgs, oMREvent, puiTimeout);
+            if (invokeState == InvokeState.Timeout)
                 return (Error_Timeout);
-            else if (uiStatus == InvokeState.InvokeFailed)
+            else if (invokeState == InvokeState.InvokeFailed)
                 return (internalSendPriorityData(pbyteData, pbWaitForAbort, puiTimeout));
 
             return ((uint)arlArgs[arlArgs.Count - 1]);
