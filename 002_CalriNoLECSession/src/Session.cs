@@ -2048,18 +2048,18 @@ namespace CalriNo.LECSession
                 if (!client.IsConnected)
                     return Error_Network;
 
-                string strFile;
+                string strFolder;
 
                 if ((int)FileDestination.JobFlash == targetLocation)
                 {
-                    strFile = JobRemoteInternalPath.Replace("\\", "/");
+                    strFolder = JobRemoteInternalPath.Replace("\\", "/");
                     // The cached list is cleared before listing, so a listing failure leaves it
                     // empty rather than stale.
                     flashJobFileItemList.Clear();
                 }
                 else if ((int)FileDestination.JobUSB == targetLocation)
                 {
-                    strFile = JobRemoteExternalPath.Replace("\\", "/");
+                    strFolder = JobRemoteExternalPath.Replace("\\", "/");
                     usbJobFileItemList.Clear();
                 }
                 else
@@ -2070,11 +2070,11 @@ namespace CalriNo.LECSession
 
                 // Set the destination path.  FTP servers will assume this
                 //  directory exists, so manually verify with workdir property.
-                if (strFile.CompareTo(client.WorkDir) != 0)
+                if (strFolder.CompareTo(client.WorkDir) != 0)
                 {
-                    client.ChangeWorkDir(strFile);
+                    client.ChangeWorkDir(strFolder);
 
-                    if (strFile.CompareTo(client.WorkDir) != 0)
+                    if (strFolder.CompareTo(client.WorkDir) != 0)
                     {
                         // This early return disconnects, but the non-connected and exception paths
                         // leave the connection to the library.
@@ -2227,30 +2227,30 @@ namespace CalriNo.LECSession
                     return Error_Network;
 
                 // Set the working path to the corresponding job directory
-                string strFile;
+                string strFolder;
 
                 switch (targetLocation)
                 {
                     case (int)FileDestination.JobFlash:
-                        strFile = JobRemoteInternalPath.Replace("\\", "/");
+                        strFolder = JobRemoteInternalPath.Replace("\\", "/");
                         break;
                     case (int)FileDestination.JobUSB:
-                        strFile = JobRemoteExternalPath.Replace("\\", "/");
+                        strFolder = JobRemoteExternalPath.Replace("\\", "/");
                         break;
                     default:
                         // An empty folder name makes the check below try to change to "" and fail
                         // with Error_PathNotFound for non-job targets.
-                        strFile = "";
+                        strFolder = "";
                         break;
                 }
 
                 // Set the destination path.  FTP servers will assume this
                 //  directory exists, so manually verify with workdir property.
-                if (strFile.CompareTo(client.WorkDir) != 0)
+                if (strFolder.CompareTo(client.WorkDir) != 0)
                 {
-                    client.ChangeWorkDir(strFile);
+                    client.ChangeWorkDir(strFolder);
 
-                    if (strFile.CompareTo(client.WorkDir) != 0)
+                    if (strFolder.CompareTo(client.WorkDir) != 0)
                     {
                         client.Disconnect();
                         return (Error_PathNotFound);
@@ -3759,20 +3759,20 @@ namespace CalriNo.LECSession
         {
 
             // Select the remote directory for the target location.
-            string strFile;
+            string strRemoteFolder;
             switch (targetLocation)
             {
                 case (int)FileDestination.Config:
-                    strFile = ConfigRemotePath;
+                    strRemoteFolder = ConfigRemotePath;
                     break;
                 case (int)FileDestination.Fonts:
-                    strFile = FontPath;
+                    strRemoteFolder = FontPath;
                     break;
                 case (int)FileDestination.JobFlash:
-                    strFile = JobRemoteInternalPath;
+                    strRemoteFolder = JobRemoteInternalPath;
                     break;
                 case (int)FileDestination.JobUSB:
-                    strFile = JobRemoteExternalPath;
+                    strRemoteFolder = JobRemoteExternalPath;
                     break;
                 default:
                     return Error_PathNotFound;
@@ -3807,7 +3807,7 @@ namespace CalriNo.LECSession
             //   Use this property in the finally clause to disconnect any lingering connections.
             moveFileConnection = client;
 
-            string strFolder = strFile.Replace("\\", "/");
+            string strFolder = strRemoteFolder.Replace("\\", "/");
 
             // Set the destination path.  FTP servers will assume this
             //  directory exists, so manually verify with workdir property.
