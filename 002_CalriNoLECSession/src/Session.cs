@@ -1765,10 +1765,10 @@ namespace CalriNo.LECSession
                 poData.ToBytes(), pstrStorageName, pbOverwrite, puiTimeout, true));
         }
 
-        private uint sendBinaryData(int piDataType, byte[] pstrData, uint puiTimeout)
+        private uint sendBinaryData(int piDataType, byte[] pbyteData, uint puiTimeout)
         {
             return (sendBinaryData(piDataType, (int)FileDestination.JobFlash,
-                pstrData, "", true, puiTimeout, true));
+                pbyteData, "", true, puiTimeout, true));
         }
 
         /// <summary>
@@ -1776,7 +1776,7 @@ namespace CalriNo.LECSession
         /// </summary>
         /// <param name="piDataType">The data type.</param>
         /// <param name="fileDestination">Destination flash system.</param>
-        /// <param name="pstrData">Raw byte data.</param>
+        /// <param name="pbyteData">Raw byte data.</param>
         /// <param name="pstrStorageName">Storage path</param>
         /// <param name="pbOverwrite">True to overwrite data.</param>
         /// <param name="puiTimeout">Timeout value.</param>
@@ -1785,7 +1785,7 @@ namespace CalriNo.LECSession
         public uint sendBinaryData(
             int piDataType,
             int fileDestination,
-            byte[] pstrData,
+            byte[] pbyteData,
             string pstrStorageName,
             bool pbOverwrite,
             uint puiTimeout,
@@ -1797,7 +1797,7 @@ namespace CalriNo.LECSession
             arlArgs.Add(oMREvent);
             arlArgs.Add(piDataType);
             arlArgs.Add(fileDestination);
-            arlArgs.Add(pstrData);
+            arlArgs.Add(pbyteData);
             arlArgs.Add(pstrStorageName);
             arlArgs.Add(pbOverwrite);
             arlArgs.Add(puiTimeout);
@@ -1807,7 +1807,7 @@ namespace CalriNo.LECSession
             if (invokeState == InvokeState.Timeout)
                 return (Error_Timeout);
             else if (invokeState == InvokeState.InvokeFailed)
-                return (internalSendBinaryData(piDataType, fileDestination, pstrData, pstrStorageName, pbOverwrite, puiTimeout, bJobExtension));
+                return (internalSendBinaryData(piDataType, fileDestination, pbyteData, pstrStorageName, pbOverwrite, puiTimeout, bJobExtension));
 
             return ((uint)arlArgs[arlArgs.Count - 1]);
         }
@@ -1820,13 +1820,13 @@ namespace CalriNo.LECSession
             ManualResetEvent oMREvent = (ManualResetEvent)arlArgs[0];
             int piDataType = (int)arlArgs[1];
             int fileDestination = (int)arlArgs[2];
-            byte[] pstrData = (byte[])arlArgs[3];
+            byte[] pbyteData = (byte[])arlArgs[3];
             string pstrStorageName = (string)arlArgs[4];
             bool pbOverwrite = (bool)arlArgs[5];
             uint puiTimeout = (uint)arlArgs[6];
             bool bJobExtension = (bool)arlArgs[7];
 
-            uint uiStatus = internalSendBinaryData(piDataType, fileDestination, pstrData, pstrStorageName, pbOverwrite, puiTimeout, bJobExtension);
+            uint uiStatus = internalSendBinaryData(piDataType, fileDestination, pbyteData, pstrStorageName, pbOverwrite, puiTimeout, bJobExtension);
 
             arlArgs.Add(uiStatus);
             oMREvent.Set();
@@ -1836,7 +1836,7 @@ namespace CalriNo.LECSession
         /// Picks the remote file name from the data type, then writes either next to the storage
         /// path on the local drive or via a temporary file and FTP.
         /// </summary>
-        private uint internalSendBinaryData(int piDataType, int targetLocation, byte[] pstrData, string pstrStorageName, bool pbOverwrite, uint puiTimeout, bool bJobExtension)
+        private uint internalSendBinaryData(int piDataType, int targetLocation, byte[] pbyteData, string pstrStorageName, bool pbOverwrite, uint puiTimeout, bool bJobExtension)
         {
             try
             {
@@ -1859,8 +1859,8 @@ namespace CalriNo.LECSession
                     case (int)DataType.LocalJobData2:
                         // Reads a little-endian opcode from the first two bytes; an array shorter
                         // than two bytes throws and yields Error_Exception.
-                        uiOpcode = pstrData[1];
-                        uiOpcode = (ushort)(pstrData[0] + (uiOpcode << 8));
+                        uiOpcode = pbyteData[1];
+                        uiOpcode = (ushort)(pbyteData[0] + (uiOpcode << 8));
                         string fileExtension = ".psl";
                         if (bJobExtension)
                         {
@@ -1902,7 +1902,7 @@ namespace CalriNo.LECSession
                     {
                         return Error_LocalAccess;
                     }
-                    tw.Write(pstrData);
+                    tw.Write(pbyteData);
                     tw.Flush();
                     tw.Close();
                     return Success;
@@ -1916,7 +1916,7 @@ namespace CalriNo.LECSession
                     {
                         return Error_LocalAccess;
                     }
-                    tw.Write(pstrData);
+                    tw.Write(pbyteData);
                     tw.Flush();
                     tw.Close();
 
