@@ -217,11 +217,11 @@ namespace CalriNo.LECSession
 
 				// The trigger mode goes in the high byte and the port in the low byte. Example:
 				// mode 3 and port 2 give 0x0302 = 770.
-				short index = (short)(((byte)TriggerMode)*256);
-				index += (short)ExternalPort;
+				short modeAndPort = (short)(((byte)TriggerMode)*256);
+				modeAndPort += (short)ExternalPort;
 
 				command = new AtCommand(LECOpcodes.Op_Trigger_Measurement_Start, 
-					index, 
+					modeAndPort, 
 					ExternalStartTimeout, 
 					(uint)ExternalStartDebounce);
 				lstData.Add(command);

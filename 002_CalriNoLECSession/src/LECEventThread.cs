@@ -546,25 +546,25 @@ namespace CalriNo.LECSession
 					xmlWriter.WriteWhitespace("\r\n\t");
 					if (bInt32)
 					{
-						uint xml = System.BitConverter.ToUInt32(regData, i);
-						xmlWriter.WriteElementString(regName, "0x" + xml.ToString("X"));
+						uint regValue = System.BitConverter.ToUInt32(regData, i);
+						xmlWriter.WriteElementString(regName, "0x" + regValue.ToString("X"));
 					}
 					else if (bUInt16)
 					{
 						// The 16-bit types read only the low two bytes of the register; the upper
 						// half is ignored.
-						ushort xml = System.BitConverter.ToUInt16(regData, i);
-						xmlWriter.WriteElementString(regName, xml.ToString());
+						ushort regValue = System.BitConverter.ToUInt16(regData, i);
+						xmlWriter.WriteElementString(regName, regValue.ToString());
 					}
 					else if (bInt16 )
 					{
-						short xml = System.BitConverter.ToInt16(regData, i);
-						xmlWriter.WriteElementString(regName, xml.ToString());
+						short regValue = System.BitConverter.ToInt16(regData, i);
+						xmlWriter.WriteElementString(regName, regValue.ToString());
 					}
 					else if (bBool)
 					{
-						int xml = System.BitConverter.ToInt32(regData, i);
-						xmlWriter.WriteElementString(regName, xml.ToString());
+						int regValue = System.BitConverter.ToInt32(regData, i);
+						xmlWriter.WriteElementString(regName, regValue.ToString());
 					}
 				}
 			}
@@ -591,10 +591,10 @@ namespace CalriNo.LECSession
 				int regNum = i == 0 ? 0 : i / 4;
 
 				xmlWriter.WriteWhitespace("\r\n\t");
-				uint xml = System.BitConverter.ToUInt32(regData, i);
+				uint regValue = System.BitConverter.ToUInt32(regData, i);
 				// Values are written as unsigned decimals, unlike the hex fields in the named
 				// form.
-				xmlWriter.WriteElementString("reg"+regNum.ToString(), xml.ToString());
+				xmlWriter.WriteElementString("reg"+regNum.ToString(), regValue.ToString());
 				
 			}
 			xmlWriter.WriteWhitespace("\r\n");
