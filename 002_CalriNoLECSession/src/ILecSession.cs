@@ -449,9 +449,9 @@ namespace CalriNo.LECSession
         /// OperatorVarID = 15,         //!< Configuration blocks 
         /// PerformanceMatrixID = 16    //!< Performance parameters 
         /// -->
-        /// <param name="pstrFilename">Name of the file to request from the server that contains the configuration information.</param>
+        /// <param name="pstrStorageName">Name of the file to request from the server that contains the configuration information.</param>
         /// <param name="poData">The configuration data object returned from the server.  The configuration data object is returned from this method rather than as an argument in order to promote wider language support.</param>
-        /// <param name="iTimeout">Timeout, in seconds.  Specify zero for infinite timeout.</param>
+        /// <param name="puiTimeout">Timeout, in seconds.  Specify zero for infinite timeout.</param>
         /// <returns> Success if the function executes successfully.</returns>
         uint requestFixedData(int piDataType, string pstrStorageName, out BaseConfig poData, uint puiTimeout);
 
@@ -485,7 +485,7 @@ namespace CalriNo.LECSession
         /// <param name="pstrData">
         /// XML formatted string containing the configuration data wrapped in the Data tag.
         /// </param>
-        /// <param name="iTimeout">Timeout, in seconds.</param>
+        /// <param name="puiTimeout">Timeout, in seconds.</param>
         /// <returns>
         /// Success if the function executes successfully.
         /// </returns>

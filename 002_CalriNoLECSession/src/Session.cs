@@ -1108,7 +1108,7 @@ namespace CalriNo.LECSession
         /// <summary>
         /// Logs the client out of the server.
         /// </summary>
-        /// <param name="puiTimout"></param>
+        /// <param name="puiTimeout"></param>
         /// <returns></returns>
         public uint logoutSession(uint puiTimeout)
         {
@@ -1154,7 +1154,7 @@ namespace CalriNo.LECSession
         /// <summary>
         /// Logs the client out of the server.
         /// </summary>
-        /// <param name="puiTimout"></param>
+        /// <param name="puiTimeout"></param>
         /// <returns></returns>
         private uint internalLogoutSession(uint puiTimeout)
         {
