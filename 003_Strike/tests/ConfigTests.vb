@@ -1,6 +1,6 @@
 Imports DS4Core
 
-' Settings, connection, board IO and macros (issues 4 and 8), driven as frm_Conf and frm_main drive
+' Settings, connection, board IO and macros, driven as frm_Conf and frm_main drive
 ' DS4Core. Each test points its own thread at a temporary settings file; the board is the stand-in
 ' stubs/EC1000/ec1000.py on a free port of 127.0.0.1.
 Public Class ConfigTests
@@ -81,14 +81,14 @@ Public Class ConfigTests
         Dim g = Finestra()
         Assert.Equal({250D, "15001", True, "EseguiJob", "StartMark"}, {Controllo(g, "num_jumpDelay").Value, Controllo(g, "txt_BoardPort").Text,
                      Controllo(g, "chk_AbilitaInterlock").Checked, Controllo(g, "list_MapInput").Rows(3).Cells(1).Value, Controllo(g, "list_MapInput").Rows(9).Cells(1).Value})
-        ' Issue 18: an empty port is refused before any setting changes.
+        ' An empty port is refused before any setting changes.
         Controllo(g, "txt_BoardIP").Text = "10.0.0.9"
         Controllo(g, "txt_BoardPort").Text = ""
         ChiudendoIDialoghi(Sub() GetType(frm_Conf).GetMethod("SalvaConfig", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, Nothing))
         Assert.Equal("127.0.0.1", GetType(frm_Conf).GetField("_laser", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(g).BoardIP)
     End Sub
 
-    ' Issue 18: the IO panel's flags are set on the window's thread. With no board the reads fail, so
+    ' The IO panel's flags are set on the window's thread. With no board the reads fail, so
     ' Errore comes on.
     <Fact>
     Public Sub FinestraPannelloIO_FlagSulThreadDellaFinestra()

@@ -1,6 +1,6 @@
 Imports DS4Core
 
-' Marking on the board (issue 7), driven as frm_main drives DS4Core, against the stand-in board
+' Marking on the board, driven as frm_main drives DS4Core, against the stand-in board
 ' stubs/EC1000/ec1000.py on a free port of 127.0.0.1. What the board received is read from its log.
 Public Class EsecuzioneTests
     Implements IDisposable

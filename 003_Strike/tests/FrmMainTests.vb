@@ -37,7 +37,7 @@ Public Class FrmMainTests
         Assert.Equal("Disconnesso", StatoConnessione(PortaLibera()))
     End Sub
 
-    ' Issue 11: after pen 1's power was typed in the pen grid and pen 2's enabled box clicked, or after
+    ' After pen 1's power was typed in the pen grid and pen 2's enabled box clicked, or after
     ' the power column was selected by its header, selecting the other object shows its pens; the
     ' edits stay on the first object.
     <Fact>
@@ -88,7 +88,7 @@ Public Class FrmMainTests
         End Try
     End Sub
 
-    ' Issue 18: a size change on an image that is not the selected object shows that image's DPI, and
+    ' A size change on an image that is not the selected object shows that image's DPI, and
     ' repetitions changed from another thread are shown on the form's thread.
     <Fact>
     Public Sub PannelloOggetto_DpiDellOggettoCambiatoERipetizioniDaAltroThread()
@@ -115,7 +115,7 @@ Public Class FrmMainTests
             End Sub)
     End Sub
 
-    ' Issue 18: renaming a layer and cancelling the box leaves its name.
+    ' Renaming a layer and cancelling the box leaves its name.
     <Fact>
     Public Sub Layer_RinominaAnnullataLasciaIlNome()
         SenzaScheda(

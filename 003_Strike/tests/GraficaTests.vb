@@ -1,6 +1,6 @@
 Imports DS4Core
 
-' Drawing on the PictureBox (issue 6): a 200x200 box, 2 pixels per mm at zoom 1, field centre at (100,100).
+' Drawing on the PictureBox: a 200x200 box, 2 pixels per mm at zoom 1, field centre at (100,100).
 Public Class GraficaTests
     Implements IDisposable
 

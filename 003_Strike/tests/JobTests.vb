@@ -1,6 +1,6 @@
 Imports DS4Core
 
-' The job (issue 5), driven as frm_main drives DS4Core. Test files are made at run time.
+' The job, driven as frm_main drives DS4Core. Test files are made at run time.
 Public Class JobTests
     Implements IDisposable
 
