@@ -205,7 +205,7 @@ Partial Public Class frm_main
 
 #Region "Apertura form e settaggi iniziali"
 
-    Private Sub frm_ciclo_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frm_main_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             Globali.InitFrm(Me, "Main")
 
