@@ -124,9 +124,9 @@ Partial Public Class frm_Conf
                 ' As with the trigger list, ModoStart values 0 to 2 are added in order so that
                 ' ModalitaStart can be used directly as the index.
                 For i As Integer = 0 To 2
-                    Dim mse As DS4Core.DS4components.ModoStart
-                    mse = i
-                    Me.com_ModoStart.Items.Add(mse.ToString)
+                    Dim modo As DS4Core.DS4components.ModoStart
+                    modo = i
+                    Me.com_ModoStart.Items.Add(modo.ToString)
                 Next
                 Me.com_ModoStart.SelectedIndex = .ModalitaStart
             End With
@@ -414,16 +414,16 @@ Partial Public Class frm_Conf
     Private Sub btn_compila_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_compila.Click
         List_error.Items.Clear()
 
-        Dim compiler As CompilerResults
+        Dim risultato As CompilerResults
         ' Only the editor text is compiled here. The stored macro does not change until it is
         ' saved.
-        compiler = DS4Compiler.Compile(Me.txt_Macro.Text, _laser)
+        risultato = DS4Compiler.Compile(Me.txt_Macro.Text, _laser)
         ' The list is cleared first so it shows only the latest compile. The CodeDom error
         ' collection also carries warnings, so they appear here too. An empty list means nothing
         ' was reported.
-        For err As Integer = 0 To compiler.Errors.Count - 1
+        For err As Integer = 0 To risultato.Errors.Count - 1
             Dim verr As String
-            verr = compiler.Errors(err).ErrorText
+            verr = risultato.Errors(err).ErrorText
             List_error.Items.Add(verr)
         Next
     End Sub

@@ -86,20 +86,20 @@ Partial Public Class frm_Conf
             If chk_Interlock2.Checked Then DS4Core.Binary.SetBit(byteVal, 1)
             If chk_Interlock1.Checked Then DS4Core.Binary.SetBit(byteVal, 0)
             .InterlockConfig = byteVal
-            Dim segnC As DS4components.SegnaliInput
+            Dim funzione As DS4components.SegnaliInput
             ' Each of the ten map rows is matched by name against SegnaliInput values -1 to 7.
             ' When no name matches, the row gets Nessuno. The grid must hold at least ten rows.
             For Ch As Integer = 0 To 9
-                segnC = DS4components.SegnaliInput.Nessuno
+                funzione = DS4components.SegnaliInput.Nessuno
                 For segn As Integer = -1 To 7
                     ' Enum ToString gives the member name, or the number as text when the value
                     ' has no named member.
                     If CType(CType(segn, DS4Core.DS4components.SegnaliInput).ToString, String) = list_MapInput.Rows(Ch).Cells(1).Value Then
-                        segnC = CType(segn, DS4components.SegnaliInput)
+                        funzione = CType(segn, DS4components.SegnaliInput)
                         Exit For
                     End If
                 Next
-                .SetDS4InputName(CType(Ch, DS4components.SegnaliInput), segnC)
+                .SetDS4InputName(CType(Ch, DS4components.SegnaliInput), funzione)
             Next
             ' Settings are persisted before InviaConfigDefault sends them to the board.
             .SaveConfig()
