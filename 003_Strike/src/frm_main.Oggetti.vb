@@ -187,7 +187,7 @@ Partial Public Class frm_main
         If e.KeyValue = Keys.Enter Then
             ' Position is sent in millimetres, measured from the object's centre; the refresh
             ' handlers read it back with the same unit and reference.
-            Laser.PosizioneX(Laser.ObjectSelected, globali.UnitaMisura.Millimetri, globali.TipoCentro.Centro) = num_posX.Value
+            Laser.PosizioneX(Laser.ObjectSelected, Globali.UnitaMisura.Millimetri, Globali.TipoCentro.Centro) = num_posX.Value
             ' Enter commits the value to the selected object and clears the highlight; any other
             ' key marks the field yellow until Enter is pressed.
             sender.StateCommon.Back.Color1 = Nothing
@@ -201,12 +201,12 @@ Partial Public Class frm_main
             Invoke(d, New Object() {indiceObj})
         Else
             ' Value must lie within the control's Minimum and Maximum, or the assignment throws.
-            num_posX.Value = Laser.PosizioneX(indiceObj, globali.UnitaMisura.Millimetri, globali.TipoCentro.Centro)
+            num_posX.Value = Laser.PosizioneX(indiceObj, Globali.UnitaMisura.Millimetri, Globali.TipoCentro.Centro)
         End If
     End Sub
     Private Sub num_posY_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles num_posY.KeyDown
         If e.KeyValue = Keys.Enter Then
-            Laser.PosizioneY(Laser.ObjectSelected, globali.UnitaMisura.Millimetri, globali.TipoCentro.Centro) = num_posY.Value
+            Laser.PosizioneY(Laser.ObjectSelected, Globali.UnitaMisura.Millimetri, Globali.TipoCentro.Centro) = num_posY.Value
             sender.StateCommon.Back.Color1 = Nothing
         Else
             sender.StateCommon.Back.Color1 = Drawing.Color.Yellow
@@ -217,12 +217,12 @@ Partial Public Class frm_main
             Dim d As New ModificataPosizioneYCallback(AddressOf ModificataPosizioneY)
             Invoke(d, New Object() {indiceObj})
         Else
-            num_posY.Value = Laser.PosizioneY(indiceObj, globali.UnitaMisura.Millimetri, globali.TipoCentro.Centro)
+            num_posY.Value = Laser.PosizioneY(indiceObj, Globali.UnitaMisura.Millimetri, Globali.TipoCentro.Centro)
         End If
     End Sub
     Private Sub num_Width_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles num_Width.KeyDown
         If e.KeyValue = Keys.Enter Then
-            Laser.Larghezza(Laser.ObjectSelected, globali.UnitaMisura.Millimetri) = num_Width.Value
+            Laser.Larghezza(Laser.ObjectSelected, Globali.UnitaMisura.Millimetri) = num_Width.Value
             sender.StateCommon.Back.Color1 = Nothing
         Else
             sender.StateCommon.Back.Color1 = Drawing.Color.Yellow
@@ -233,7 +233,7 @@ Partial Public Class frm_main
             Dim d As New ModificataLarghezzaCallback(AddressOf ModificataLarghezza)
             Invoke(d, New Object() {indiceObj})
         Else
-            num_Width.Value = Laser.Larghezza(indiceObj, globali.UnitaMisura.Millimetri)
+            num_Width.Value = Laser.Larghezza(indiceObj, Globali.UnitaMisura.Millimetri)
             Dim t As TipoOggetto = Laser.Tipo(indiceObj)
             ' Only raster objects carry DPI, so the DS4Raster cast is guarded by the type check.
             If t = TipoOggetto.Raster Then num_ImmDpiX.Value = CType(Laser.GetObj(indiceObj), DS4Raster).DPIx
@@ -241,7 +241,7 @@ Partial Public Class frm_main
     End Sub
     Private Sub num_Height_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles num_Height.KeyDown
         If e.KeyValue = Keys.Enter Then
-            Laser.Altezza(Laser.ObjectSelected, globali.UnitaMisura.Millimetri) = num_Height.Value
+            Laser.Altezza(Laser.ObjectSelected, Globali.UnitaMisura.Millimetri) = num_Height.Value
             sender.StateCommon.Back.Color1 = Nothing
         Else
             sender.StateCommon.Back.Color1 = Drawing.Color.Yellow
@@ -252,7 +252,7 @@ Partial Public Class frm_main
             Dim d As New ModificataAltezzaCallback(AddressOf ModificataAltezza)
             Invoke(d, New Object() {indiceObj})
         Else
-            num_Height.Value = Laser.Altezza(indiceObj, globali.UnitaMisura.Millimetri)
+            num_Height.Value = Laser.Altezza(indiceObj, Globali.UnitaMisura.Millimetri)
             Dim t As TipoOggetto = Laser.Tipo(indiceObj)
             If t = TipoOggetto.Raster Then num_ImmDpiY.Value = CType(Laser.GetObj(indiceObj), DS4Raster).DPIy
         End If
@@ -323,11 +323,11 @@ Partial Public Class frm_main
             ' clears the yellow "pending edit" mark.
             Dim c As Drawing.Color
             If indiceObj > -1 Then
-                num_posX.Value = Laser.PosizioneX(indiceObj, globali.UnitaMisura.Millimetri, globali.TipoCentro.Centro)
-                num_posY.Value = Laser.PosizioneY(indiceObj, globali.UnitaMisura.Millimetri, globali.TipoCentro.Centro)
-                num_posZ.Value = Laser.PosizioneZ(indiceObj, globali.UnitaMisura.Millimetri, globali.TipoCentro.Centro)
-                num_Height.Value = Laser.Altezza(indiceObj, globali.UnitaMisura.Millimetri)
-                num_Width.Value = Laser.Larghezza(indiceObj, globali.UnitaMisura.Millimetri)
+                num_posX.Value = Laser.PosizioneX(indiceObj, Globali.UnitaMisura.Millimetri, Globali.TipoCentro.Centro)
+                num_posY.Value = Laser.PosizioneY(indiceObj, Globali.UnitaMisura.Millimetri, Globali.TipoCentro.Centro)
+                num_posZ.Value = Laser.PosizioneZ(indiceObj, Globali.UnitaMisura.Millimetri, Globali.TipoCentro.Centro)
+                num_Height.Value = Laser.Altezza(indiceObj, Globali.UnitaMisura.Millimetri)
+                num_Width.Value = Laser.Larghezza(indiceObj, Globali.UnitaMisura.Millimetri)
                 chk_BloccaProporzioni.Checked = Laser.GetObjSelected.BloccaProporzioni
                 num_Rotazione.Value = Laser.Rotazione(indiceObj)
                 num_Ripetizioni.Value = Laser.Ripetizioni(indiceObj)
