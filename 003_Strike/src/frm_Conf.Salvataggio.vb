@@ -94,7 +94,7 @@ Partial Public Class frm_Conf
                 For segn As Integer = -1 To 7
                     ' Enum ToString gives the member name, or the number as text when the value
                     ' has no named member.
-                    If CType(CType(segn, DS4Core.DS4components.SegnaliInput).ToString, String) = list_MapInput.Rows(Ch).Cells(1).Value Then
+                    If CType(segn, DS4Core.DS4components.SegnaliInput).ToString = list_MapInput.Rows(Ch).Cells(1).Value Then
                         funzione = CType(segn, DS4components.SegnaliInput)
                         Exit For
                     End If

@@ -202,7 +202,7 @@ Partial Public Class frm_main
                 list_Penne.Columns.Add(New KryptonDataGridViewNumericUpDownColumn)
                 list_Penne.Columns(2).HeaderText = "#"
                 list_Penne.Columns(2).Width = 30
-                DirectCast(list_Penne.Columns(2), KryptonDataGridViewNumericUpDownColumn).ReadOnly = True
+                list_Penne.Columns(2).ReadOnly = True
                 'Potenza
                 list_Penne.Columns.Add(New KryptonDataGridViewNumericUpDownColumn)
                 list_Penne.Columns(3).HeaderText = "Pot.(%)"

@@ -332,7 +332,7 @@ Partial Public Class frm_main
                 num_Rotazione.Value = Laser.Rotazione(indiceObj)
                 num_Ripetizioni.Value = Laser.Ripetizioni(indiceObj)
                 ' TM is shown in seconds.
-                lbl_tm.Text = CType(Laser.GetObjSelected.TM(), Double).ToString() & " s"
+                lbl_tm.Text = Laser.GetObjSelected.TM().ToString() & " s"
                 Panel_Comuni.Enabled = True
                 ' The handler is detached so that selecting the row pushed from Laser is not
                 ' written back to Laser.ObjectSelected by List_Obj_SelectedIndexChanged; it is
