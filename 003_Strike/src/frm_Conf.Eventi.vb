@@ -422,9 +422,7 @@ Partial Public Class frm_Conf
         ' collection also carries warnings, so they appear here too. An empty list means nothing
         ' was reported.
         For err As Integer = 0 To risultato.Errors.Count - 1
-            Dim verr As String
-            verr = risultato.Errors(err).ErrorText
-            List_error.Items.Add(verr)
+            List_error.Items.Add(risultato.Errors(err).ErrorText)
         Next
     End Sub
 #End Region

@@ -177,8 +177,6 @@ Partial Public Class frm_main
              = GetTabPageFromXY(e.X, e.Y)
             If p_DestTabPage IsNot Nothing Then
                 'The mouse is over a tabpage
-                Dim p_TabRect As Rectangle _
-                 = Tab_Layer.GetTabRect(Tab_Layer.TabPages.IndexOf(p_DestTabPage))
                 If Tab_Layer.TabPages.IndexOf(p_DestTabPage) < Tab_Layer.TabPages.IndexOf(_SourceTabPage) Then
                     Me.Cursor = System.Windows.Forms.Cursors.PanWest
                 ElseIf Tab_Layer.TabPages.IndexOf(p_DestTabPage) > Tab_Layer.TabPages.IndexOf(_SourceTabPage) Then
@@ -206,8 +204,6 @@ Partial Public Class frm_main
                 If p_DestTabPage IsNot Nothing AndAlso Not _
                         p_DestTabPage.Equals(_SourceTabPage) Then
                     'The mouse is up over a valid place to drop the tabpage
-                    Dim p_TabRect As Rectangle _
-                     = Tab_Layer.GetTabRect(Tab_Layer.TabPages.IndexOf(p_DestTabPage))
                     If Tab_Layer.TabPages.IndexOf(p_DestTabPage) < Tab_Layer.TabPages.IndexOf(_SourceTabPage) Then
                         Laser.SpostaLayer(Tab_Layer.TabPages.IndexOf(p_DestTabPage))
                     ElseIf Tab_Layer.TabPages.IndexOf(p_DestTabPage) > Tab_Layer.TabPages.IndexOf(_SourceTabPage) Then

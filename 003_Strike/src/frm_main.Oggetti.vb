@@ -234,9 +234,8 @@ Partial Public Class frm_main
             Invoke(d, New Object() {indiceObj})
         Else
             num_Width.Value = Laser.Larghezza(indiceObj, Globali.UnitaMisura.Millimetri)
-            Dim t As TipoOggetto = Laser.Tipo(indiceObj)
             ' Only raster objects carry DPI, so the DS4Raster cast is guarded by the type check.
-            If t = TipoOggetto.Raster Then num_ImmDpiX.Value = CType(Laser.GetObj(indiceObj), DS4Raster).DPIx
+            If Laser.Tipo(indiceObj) = TipoOggetto.Raster Then num_ImmDpiX.Value = CType(Laser.GetObj(indiceObj), DS4Raster).DPIx
         End If
     End Sub
     Private Sub num_Height_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles num_Height.KeyDown
@@ -253,8 +252,7 @@ Partial Public Class frm_main
             Invoke(d, New Object() {indiceObj})
         Else
             num_Height.Value = Laser.Altezza(indiceObj, Globali.UnitaMisura.Millimetri)
-            Dim t As TipoOggetto = Laser.Tipo(indiceObj)
-            If t = TipoOggetto.Raster Then num_ImmDpiY.Value = CType(Laser.GetObj(indiceObj), DS4Raster).DPIy
+            If Laser.Tipo(indiceObj) = TipoOggetto.Raster Then num_ImmDpiY.Value = CType(Laser.GetObj(indiceObj), DS4Raster).DPIy
         End If
     End Sub
     Private Sub btn_ScalaDimPerc_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_ScalaDimPerc.Click
