@@ -119,17 +119,15 @@ Partial Public Class frm_Conf
                 segnale = i
                 Me.com_TriggerStart.Items.Add(segnale.ToString)
             Next
-            With _laser
-                Me.com_TriggerStart.SelectedIndex = .TriggerDiStart
-                ' As with the trigger list, ModoStart values 0 to 2 are added in order so that
-                ' ModalitaStart can be used directly as the index.
-                For i As Integer = 0 To 2
-                    Dim modo As DS4Core.DS4components.ModoStart
-                    modo = i
-                    Me.com_ModoStart.Items.Add(modo.ToString)
-                Next
-                Me.com_ModoStart.SelectedIndex = .ModalitaStart
-            End With
+            Me.com_TriggerStart.SelectedIndex = .TriggerDiStart
+            ' As with the trigger list, ModoStart values 0 to 2 are added in order so that
+            ' ModalitaStart can be used directly as the index.
+            For i As Integer = 0 To 2
+                Dim modo As DS4Core.DS4components.ModoStart
+                modo = i
+                Me.com_ModoStart.Items.Add(modo.ToString)
+            Next
+            Me.com_ModoStart.SelectedIndex = .ModalitaStart
 
             ' The editor opens with MacroPrimaConnessione. Other macros load when their selector
             ' is checked.
