@@ -99,14 +99,14 @@ Partial Public Class frm_Conf
             Me.chk_Interlock1.Checked = Binary.ReadBit(interlock_config, 0)
 
             ' Grid della mappatura segnali di input
-            For i As Integer = -1 To 7
+            For i As Integer = SegnaliInput.Nessuno To SegnaliInput.SpegniMacchina
                 Dim item As KryptonDataGridViewComboBoxColumn
                 item = Me.list_MapInput.Columns(1)
                 item.Items.Add(CType(i, SegnaliInput).ToString)
             Next
             ' There is one row for each of the ten DS4EC1000InputSignal values 0 to 9. Column 0
             ' holds the signal and column 1 holds the function assigned to it.
-            For i As Integer = 0 To 9
+            For i As Integer = DS4EC1000InputSignal.Interlock1 To DS4EC1000InputSignal.StartMark
                 Dim row(1) As Object
                 row(0) = CType(i, DS4EC1000InputSignal)
                 row(1) = .GetDS4InputFunction(CType(i, DS4EC1000InputSignal))
@@ -114,7 +114,7 @@ Partial Public Class frm_Conf
             Next
 
             ' trigger di start e modalita di esecuzione
-            For i As Integer = 0 To 3
+            For i As Integer = TipoSegnale.FronteSalita To TipoSegnale.LivelloBasso
                 Dim segnale As DS4Core.DS4components.TipoSegnale
                 segnale = i
                 Me.com_TriggerStart.Items.Add(segnale.ToString)
@@ -122,7 +122,7 @@ Partial Public Class frm_Conf
             Me.com_TriggerStart.SelectedIndex = .TriggerDiStart
             ' As with the trigger list, ModoStart values 0 to 2 are added in order so that
             ' ModalitaStart can be used directly as the index.
-            For i As Integer = 0 To 2
+            For i As Integer = ModoStart.Manuale To ModoStart.EsternoContinuo
                 Dim modo As DS4Core.DS4components.ModoStart
                 modo = i
                 Me.com_ModoStart.Items.Add(modo.ToString)

@@ -91,7 +91,7 @@ Partial Public Class frm_Conf
             ' When no name matches, the row gets Nessuno. The grid must hold at least ten rows.
             For Ch As Integer = 0 To 9
                 funzione = DS4components.SegnaliInput.Nessuno
-                For segn As Integer = -1 To 7
+                For segn As Integer = DS4components.SegnaliInput.Nessuno To DS4components.SegnaliInput.SpegniMacchina
                     ' Enum ToString gives the member name, or the number as text when the value
                     ' has no named member.
                     If CType(segn, DS4Core.DS4components.SegnaliInput).ToString = list_MapInput.Rows(Ch).Cells(1).Value Then

@@ -215,7 +215,7 @@ Namespace Global.DS4Core
             _erroreIO = r Is Nothing
             If _erroreIO Then Return
             Dim campo = Function(nome As String) Convert.ToInt32(r.Element(nome).Value, 16)
-            Dim stato = (campo("DIO.Interlock") And &HF) Or (campo("AuxIO_DIn") And &H1F) << 4 Or (campo("DIO.OUT") And &HF) << 14
+            Dim stato = (campo("DIO.Interlock") And &HF) Or (campo("AuxIO_DIn") And &H1F) << DS4EC1000InputSignal.user_in0 Or (campo("DIO.OUT") And &HF) << DS4EC1000InputSignal.user_out1
             If Binary.ReadBit(campo("DIO.IN"), 0) Then Binary.SetBit(stato, DS4EC1000InputSignal.StartMark)
             _statoIO = stato
         End Sub
