@@ -126,7 +126,7 @@ Partial Public Class frm_Conf
         ' The IO panel's thread posts to the controls, so it ends before they are disposed.
         Dim thr As Threading.Thread = _thr_RefreshIO
         _thr_RefreshIO = Nothing
-        If thr IsNot Nothing Then thr.Join()
+        If thr IsNot Nothing AndAlso thr.IsAlive Then thr.Join()
 
     End Sub
 

@@ -109,6 +109,15 @@ Public Class ConfigTests
         click.Invoke(f, {refresh, EventArgs.Empty})
         f.Dispose()
         Assert.False(altroThread)
+        ' Closing the window when the panel was never switched on raises no error.
+        Dim errore2 As Exception = Nothing
+        Dim gestore As New ThreadExceptionEventHandler(Sub(s, e) errore2 = e.Exception)
+        AddHandler Application.ThreadException, gestore
+        Dim g As New frm_Conf(Laser())
+        g.Show()
+        ChiudendoIDialoghi(AddressOf g.Close)
+        RemoveHandler Application.ThreadException, gestore
+        Assert.Null(errore2)
     End Sub
 
     <Fact>
