@@ -168,13 +168,14 @@ def job_text(cmds):
 class Board:
     """The board's state: registers, connected event channels, keep-alive policy."""
 
-    def __init__(self, alive_replies):
+    def __init__(self, alive_replies, alive_bytes):
         self.lock = threading.Lock()
         self.regs = [0] * REG_COUNT
         self.regs[1] = 0x00010200              # FpgaConfig / AuxIO_ID, any fixed value
         self.outputs = self.interlocks = self.power = self.laser_power = self.inputs = self.aux_inputs = 0
         self.events = []
         self.alive_replies = alive_replies
+        self.alive_bytes = alive_bytes
         self.alive_count = 0
 
     def update_registers(self):
@@ -382,8 +383,7 @@ def main():
     args = ap.parse_args()
     if args.log:
         log_file = open(args.log, "a")
-    BOARD = Board(args.alive_replies)
-    BOARD.alive_bytes = args.alive_bytes
+    BOARD = Board(args.alive_replies, args.alive_bytes)
     servers = []
     for offset, handler in enumerate((Stream, Priority, Events, Alive)):
         servers.append(Server((HOST, args.port + offset), handler))
