@@ -44,12 +44,7 @@ Public Class FrmMainTests
     Public Sub Penne_AltroOggettoDopoModificaOColonnaSelezionata()
         SenzaScheda(
             Sub(frm, laser, dir)
-                File.WriteAllText(Path.Combine(dir, "sq.plt"), "IN;SP1;PU0,0;PD400,0,400,400,0,400,0,0;SP2;PU100,100;PD300,300;")
-                laser.NuovoOggetto(Path.Combine(dir, "sq.plt"), DS4Core.TipoOggetto.Standard)
-                Using b As New Bitmap(40, 20)
-                    b.Save(Path.Combine(dir, "grigio.png"), Imaging.ImageFormat.Png)
-                End Using
-                laser.NuovoOggetto(Path.Combine(dir, "grigio.png"), DS4Core.TipoOggetto.Standard)
+                QuadratoEImmagine(laser, dir)
                 Dim g = frm.list_Penne
                 frm.List_Obj.SelectedIndex = 0
                 g.CurrentCell = g.Rows(0).Cells(3)
@@ -69,6 +64,16 @@ Public Class FrmMainTests
                 Assert.Equal(75.0, laser.GetObjSelected().Penna(0).Potenza)
                 Assert.False(laser.GetObjSelected().Penna(1).Abilitata)
             End Sub)
+    End Sub
+
+    ''' <summary>Adds a square drawn with pens 1 and 2 (object 0) and a 40 x 20 pixel image (object 1).</summary>
+    Private Shared Sub QuadratoEImmagine(ByVal laser As DS4Core.DS4Core, ByVal dir As String)
+        File.WriteAllText(Path.Combine(dir, "sq.plt"), "IN;SP1;PU0,0;PD400,0,400,400,0,400,0,0;SP2;PU100,100;PD300,300;")
+        laser.NuovoOggetto(Path.Combine(dir, "sq.plt"), DS4Core.TipoOggetto.Standard)
+        Using b As New Bitmap(40, 20)
+            b.Save(Path.Combine(dir, "grigio.png"), Imaging.ImageFormat.Png)
+        End Using
+        laser.NuovoOggetto(Path.Combine(dir, "grigio.png"), DS4Core.TipoOggetto.Standard)
     End Sub
 
     ''' <summary>Runs prova on frm_main opened with no board (its settings file in a new folder) and its Laser.</summary>
@@ -94,12 +99,7 @@ Public Class FrmMainTests
     Public Sub PannelloOggetto_DpiDellOggettoCambiatoERipetizioniDaAltroThread()
         SenzaScheda(
             Sub(frm, laser, dir)
-                File.WriteAllText(Path.Combine(dir, "sq.plt"), "IN;SP1;PU0,0;PD400,0,400,400,0,400,0,0;")
-                laser.NuovoOggetto(Path.Combine(dir, "sq.plt"), DS4Core.TipoOggetto.Standard)
-                Using b As New Bitmap(40, 20)
-                    b.Save(Path.Combine(dir, "grigio.png"), Imaging.ImageFormat.Png)
-                End Using
-                laser.NuovoOggetto(Path.Combine(dir, "grigio.png"), DS4Core.TipoOggetto.Standard)
+                QuadratoEImmagine(laser, dir)
                 frm.List_Obj.SelectedIndex = 0
                 laser.Larghezza(1, Globali.UnitaMisura.Millimetri) = 10   ' 40 x 20 pixels on 10 x 5 mm
                 Assert.Equal({101.6D, 101.6D}, {frm.num_ImmDpiX.Value, frm.num_ImmDpiY.Value})
